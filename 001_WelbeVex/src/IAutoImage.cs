@@ -16,5 +16,6 @@ namespace WelbeVex
         void SaveToFile([In, MarshalAs(UnmanagedType.BStr)] string FileName);
         [MethodImpl(MethodImplOptions.InternalCall), DispId(11)]
         void SaveToStream([In, MarshalAs(UnmanagedType.IUnknown)] object Stream);
+        [DispId(12)] string LinkFileName { [MethodImpl(MethodImplOptions.InternalCall), DispId(12)][return: MarshalAs(UnmanagedType.BStr)] get; [MethodImpl(MethodImplOptions.InternalCall), DispId(12)][param: In, MarshalAs(UnmanagedType.BStr)] set; }
     }
 }

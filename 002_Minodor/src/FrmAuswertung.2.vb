@@ -19,7 +19,7 @@ Partial Public Class FrmAuswertung
         Dim infotext As String
         Dim error_xml As String
         datum = Now()
-        DbDatum = Year(datum).ToString + Format(Month(datum), "00)") + Format(Day(datum), "00") + "-"
+        DbDatum = Year(datum).ToString + Format(Month(datum), "00)") + Format(DateAndTime.Day(datum), "00") + "-"
 
         idesdatei = ""
         vorgangprot = ""

@@ -332,7 +332,7 @@ Partial Public Class FrmAuswertung
                         vdedatum = Strings.Left(dateinamensteile(2), 4) & "-" & Mid(dateinamensteile(2), 5, 2) & "-" & Strings.Right(dateinamensteile(2), 2)
                     Catch ex As Exception
                         Protokoll.WriteEntry("Fehler beim Versuch das Dateidatum aus dem Dateiname: " & XMLExportdateiname & " zu ziehen " + ex.Message, 999)
-                        vdedatum = Year(Now).ToString & "-" & Month(Now).ToString & "-" & Day(Now).ToString
+                        vdedatum = Year(Now).ToString & "-" & Month(Now).ToString & "-" & DateAndTime.Day(Now).ToString
                     End Try
                     'Uhrzeit der Datei aus dem Namen holen
                     Try

@@ -63,7 +63,7 @@ Public Class FrmEinstAllgBPFelder
         ' Pumping messages lets ProgressChanged and RunWorkerCompleted run on the UI thread while
         ' this handler waits. Because of this wait, the check below sees the finished table.
         While BGWBPFelderEinlesen.IsBusy
-            Application.DoEvents()
+            Windows.Forms.Application.DoEvents()
         End While
 
         cmdBPFelderNeuEinlesen.Enabled = True

@@ -236,6 +236,6 @@ Partial Class FrmEinstAllgemein
     Friend WithEvents CmdWarenExport As Button
     Friend WithEvents CmdBPFelder As Button
     Friend WithEvents CmdParameter As Button
-    Friend WithEvents LblDemo As Label
-    Friend WithEvents LblHeadline As Label
+    Friend WithEvents LblDemo As System.Windows.Forms.Label
+    Friend WithEvents LblHeadline As System.Windows.Forms.Label
 End Class

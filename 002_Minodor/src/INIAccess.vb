@@ -5,8 +5,65 @@ Public Class INIAccess
 	''' null value deletes the key and a null key deletes the section; for reading, a null key lists
 	''' key names and a null section lists section names.
 	''' </summary>
-	Private Declare Unicode Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringW" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-	Private Declare Unicode Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringW" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+	' Managed replacements for the kernel32 profile functions (no Windows API here): same names and
+	' arguments, sections and keys matched without regard to case; the read result comes back ByRef.
+	Private Shared Function WritePrivateProfileString(ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
+		Dim Zeilen As New List(Of String)
+		If File.Exists(lpFileName) Then Zeilen.AddRange(File.ReadAllLines(lpFileName, System.Text.Encoding.Default))
+		Dim s As Integer = Zeilen.FindIndex(Function(z) z.Trim.Equals("[" & lpApplicationName & "]", StringComparison.OrdinalIgnoreCase))
+		Dim e As Integer = If(s < 0, -1, Zeilen.FindIndex(s + 1, Function(z) z.Trim.StartsWith("[")))
+		If e < 0 Then e = Zeilen.Count
+		If lpKeyName Is Nothing Then
+			If s >= 0 Then Zeilen.RemoveRange(s, e - s)
+		Else
+			Dim k As Integer = If(s < 0, -1, Zeilen.FindIndex(s + 1, e - s - 1, Function(z) z.Contains("=") AndAlso z.Substring(0, z.IndexOf("=")).Trim.Equals(lpKeyName, StringComparison.OrdinalIgnoreCase)))
+			If lpString Is Nothing Then
+				If k >= 0 Then Zeilen.RemoveAt(k)
+			ElseIf k >= 0 Then
+				Zeilen(k) = lpKeyName & "=" & lpString
+			ElseIf s >= 0 Then
+				Do While e - 1 > s AndAlso Zeilen(e - 1).Trim = ""
+					e -= 1
+				Loop
+				Zeilen.Insert(e, lpKeyName & "=" & lpString)
+			Else
+				Zeilen.Add("[" & lpApplicationName & "]")
+				Zeilen.Add(lpKeyName & "=" & lpString)
+			End If
+		End If
+		Try
+			File.WriteAllLines(lpFileName, Zeilen, System.Text.Encoding.Default)
+			Return 1
+		Catch ex As Exception
+			Return 0
+		End Try
+	End Function
+	Private Shared Function GetPrivateProfileString(ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByRef lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+		Dim Namen As New List(Of String)
+		Dim Wert As String = Nothing
+		Dim Abschnitt As String = Nothing
+		If File.Exists(lpFileName) Then
+			For Each Zeile As String In File.ReadAllLines(lpFileName, System.Text.Encoding.Default)
+				Dim z As String = Zeile.Trim
+				If z.StartsWith("[") AndAlso z.EndsWith("]") Then
+					Abschnitt = z.Substring(1, z.Length - 2).Trim
+					If lpApplicationName Is Nothing Then Namen.Add(Abschnitt)
+				ElseIf z.Contains("=") AndAlso lpApplicationName IsNot Nothing AndAlso String.Equals(Abschnitt, lpApplicationName, StringComparison.OrdinalIgnoreCase) Then
+					Dim Schluessel As String = z.Substring(0, z.IndexOf("=")).Trim
+					If lpKeyName Is Nothing Then
+						Namen.Add(Schluessel)
+					ElseIf Wert Is Nothing AndAlso Schluessel.Equals(lpKeyName, StringComparison.OrdinalIgnoreCase) Then
+						Wert = z.Substring(z.IndexOf("=") + 1).Trim
+					End If
+				End If
+			Next
+		End If
+		' Name lists: each name followed by a null character, as the API returns them.
+		Dim Ergebnis As String = If(lpApplicationName Is Nothing OrElse lpKeyName Is Nothing, String.Concat(Namen.Select(Function(n) n & vbNullChar)), If(Wert, If(lpDefault, "")))
+		If Ergebnis.Length > nSize - 1 Then Ergebnis = Ergebnis.Substring(0, Math.Max(nSize - 1, 0))
+		lpReturnedString = Ergebnis
+		Return Ergebnis.Length
+	End Function
 
 	' *****************************************************************************************
 	' INIRead

@@ -133,7 +133,7 @@ Module MdlLoginAllgemein
             Meldung = "Datenbankserver: " & FBserver & " - Alias: " & DatenbankAlias
             Protokoll.WriteEntryProcedure(Meldung, 999)
         Else
-            FBcsb.Database = CommonAppDataFolder & "\Datenbank\" & CSProgrammName & ".FDB"
+            FBcsb.Database = IO.Path.Combine(CommonAppDataFolder, "Datenbank", CSProgrammName & ".FDB")
             Try
                 ' FileLen throws if the file is missing. The empty Catch then skips only the size
                 ' log, and the existence check below reports the missing file.
@@ -389,7 +389,7 @@ Module MdlLoginAllgemein
         ' The name is compared in upper case, so any casing of the program name takes this branch.
         If CSProgrammName.ToUpper = "MINODOR" Then
             'Beim Minodor Installer ist das anders ...
-            Unterordner = Mid(System.IO.Path.GetDirectoryName(Application.ExecutablePath), InStrRev(System.IO.Path.GetDirectoryName(Application.ExecutablePath), "\") + 1)
+            Unterordner = Mid(System.IO.Path.GetDirectoryName(Application.ExecutablePath), InStrRev(System.IO.Path.GetDirectoryName(Application.ExecutablePath), IO.Path.DirectorySeparatorChar) + 1)
             ' When IsIde() is true, the program name is used instead of the build output folder
             ' name.
             If IsIde() = True Then

@@ -2,10 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports WelbeVex
-Imports WelbeVex.AutoDataSet
-Imports WelbeVex.AutoField
 Imports WelbeVex.AutoTable
-Imports WelbeVex.AutoFields
 
 Module mdlBPKonstMandant_RDG
 	

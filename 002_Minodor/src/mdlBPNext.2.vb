@@ -9,7 +9,6 @@ Imports System.Web
 
 Partial Module mdlBPNext
 
-    Private Const SWP_HIDEWINDOW As Integer = &H80
 
     ''' <summary>
     ''' Öffnet die Datensätze als DataSet in BPBanken
@@ -154,7 +153,7 @@ Partial Module mdlBPNext
             GC.Collect()
             GC.WaitForPendingFinalizers()
             GC.Collect()
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(app)
+            If System.Runtime.InteropServices.Marshal.IsComObject(app) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(app)
         Catch ex As Exception
 
             Meldung = "Modul: BPgetKundendaten: Ein Fehler ist aufgetreten bei ReleaseCom: " & ex.Message
@@ -196,7 +195,7 @@ Partial Module mdlBPNext
             ' machine; that is the only test made here.
             Dim Testclient As New WelbeVex.Application
             BPCheckIfClientisInstalled = True
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(Testclient)
+            If System.Runtime.InteropServices.Marshal.IsComObject(Testclient) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(Testclient)
         Catch ex As Exception
             BPCheckIfClientisInstalled = False
         End Try

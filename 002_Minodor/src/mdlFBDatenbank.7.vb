@@ -4,7 +4,6 @@ Imports FirebirdSql.Data.FirebirdClient
 
 
 Partial Module mdlFBDatenbank
-    Public Const FBPROTECTIONKEY As String = "PLACEHOLDER_PROTECTION_KEY"
 
     ''' <summary>
     ''' Loads the columns named in FBMultipleFieldNames_HASH for one row into that hash. It always

@@ -2,7 +2,6 @@ Imports FirebirdSql.Data.FirebirdClient
 
 Partial Module mdlFBDatenbank
 
-    Public Const FBPROTECTIONKEY As String = "YOUR_PROTECTION_KEY"
 
     Public Function FBGetFieldnames(Zieltabelle As String,
                                     Optional FBCon As FbConnection = Nothing) As List(Of String)

@@ -134,7 +134,7 @@ Partial Module mdlbpkonstArtikel
 NaechstesFeld:
             ' This runs once per field, including skipped ones, to keep the window responsive
             ' during the copy.
-            Application.DoEvents()
+            Windows.Forms.Application.DoEvents()
         Next
         ' ArtNr is excluded from the copy loop and is set here to the target number.
         BPArtikel2_ArtNr.Text = Zielartnr
@@ -256,7 +256,7 @@ NaechstesFeld:
                 End Try
                 ' Advances the read cursor after the Post, whether or not the Post succeeded.
                 BPArtikelLieferanten.Next()
-                Application.DoEvents()
+                Windows.Forms.Application.DoEvents()
             Loop
 
         End If
@@ -368,7 +368,7 @@ NaechstesFeld:
 
                 End Try
                 BPLager.Next()
-                Application.DoEvents()
+                Windows.Forms.Application.DoEvents()
             Loop
 
         End If
