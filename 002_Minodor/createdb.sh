@@ -3,12 +3,10 @@
 # src/Datenbank/Minodor.sql in it, with the user and password the program connects with.
 #
 # Embedded (default, no server needed):
-#   createdb.sh [-f] [-a] [TARGET.FDB]
+#   createdb.sh [-f] [TARGET.FDB]
 #     TARGET  default $MINODOR_FDB, else $MINODOR_DATADIR/Datenbank/Minodor.FDB
 #             ($MINODOR_DATADIR default /usr/share/Allerex/bin: CommonApplicationData under Mono,
 #             "Allerex", the name of the folder holding Minodor.exe)
-#     -a      also register the path as the program builds it (<data folder>\Datenbank\Minodor.FDB,
-#             backslashes) as an alias in databases.conf, so the engine finds the file under Mono
 # Server (the local server must run: service firebird3.0 start):
 #   createdb.sh -s [-f] [-n ALIAS] [-i DATADIR] [TARGET.FDB]
 #     TARGET  default /var/lib/firebird/3.0/data/Minodor.FDB (the server runs as user firebird)
@@ -27,11 +25,10 @@ DBCONF=$FB_ETC/databases.conf
 SQL=${MINODOR_SQL:-$(cd "$(dirname "$0")" && pwd)/src/Datenbank/Minodor.sql}
 DATADIR=${MINODOR_DATADIR:-/usr/share/Allerex/bin}
 
-mode=embedded force=0 winalias=0 alias=Minodor inidir=""
-while getopts "safn:i:h" opt; do
+mode=embedded force=0 alias=Minodor inidir=""
+while getopts "sfn:i:h" opt; do
     case $opt in
         s) mode=server ;;
-        a) winalias=1 ;;
         f) force=1 ;;
         n) alias=$OPTARG ;;
         i) inidir=$OPTARG ;;
@@ -81,10 +78,6 @@ CREATE DATABASE '$target' USER '$FB_USER' PASSWORD '$FB_PASS' PAGE_SIZE 16384 DE
 EOF
     isql -user "$FB_USER" -password "$FB_PASS" -i "$SQL" "$target"
     echo "created (embedded): $target"
-    if [ $winalias = 1 ]; then
-        [ "$(basename "$(dirname "$target")")" = Datenbank ] || die "-a needs a target in a folder named Datenbank"
-        register_alias "$(dirname "$(dirname "$target")")\\Datenbank\\$(basename "$target")" "$target"
-    fi
 else
     dir=$(dirname "$target")
     mkdir -p "$dir"

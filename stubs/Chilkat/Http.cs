@@ -115,6 +115,11 @@ namespace Chilkat
         private bool Get(string method, string url, Stream target, StringBuilder log, out string contentType)
         {
             contentType = null;
+            // Setting of this stand-in: MINODOR_HTTP_HOST (http://host:port) receives every request,
+            // with the path and query of the URL the program names.
+            string host = Environment.GetEnvironmentVariable("MINODOR_HTTP_HOST");
+            if (!string.IsNullOrEmpty(host))
+                url = host.TrimEnd('/') + new Uri(url).PathAndQuery;
             var req = (HttpWebRequest)WebRequest.Create(url);
             req.Method = "GET";
             req.AllowAutoRedirect = true;
