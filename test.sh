@@ -11,7 +11,7 @@ Xvfb :78 -screen 0 1280x1024x24 >/dev/null 2>&1 &
 xvfb=$!
 export DISPLAY=:78
 sleep 1
-mono bin/Tests/xunit.console.exe bin/Tests/Minodor.Tests.dll -noshadow -parallel none -nologo 2>&1 | tee /tmp/minodor-tests.log
+mono bin/Tests/xunit.console.exe bin/Tests/Minodor.Tests.dll -noshadow -parallel none -nologo "$@" 2>&1 | tee /tmp/minodor-tests.log
 rc=${PIPESTATUS[0]}
 kill $xvfb 2>/dev/null
 line=$(grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+" /tmp/minodor-tests.log | tail -1)

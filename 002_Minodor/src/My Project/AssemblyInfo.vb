@@ -16,3 +16,6 @@ Imports System.Runtime.InteropServices
 
 <Assembly: AssemblyVersion("1.0.0.0")>
 <Assembly: AssemblyFileVersion("1.0.0.0")>
+
+' The tests drive the forms through their default instances and controls.
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("Minodor.Tests")>
