@@ -58,13 +58,13 @@ Public NotInheritable Class ProgramHarness
                     Messages.Add(f.Text & ": " & text)
                     f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
                 End SyncLock
-            ElseIf f.GetType().Namespace = "Microsoft.VisualBasic" OrElse f.GetType().Name.Contains("InputBox") Then
-                Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
-                If box IsNot Nothing Then box.Text = InputAnswer
+            ElseIf f.GetType() Is GetType(Form) AndAlso f.AcceptButton IsNot Nothing AndAlso f.Controls.OfType(Of TextBox)().Any() Then
+                ' The input box of the VB runtime: a plain form with a text box, OK and Cancel.
                 SyncLock Gate
                     Messages.Add(f.Text & ": (input) " & InputAnswer)
                 End SyncLock
-                f.DialogResult = If(InputAnswer = "", DialogResult.Cancel, DialogResult.OK)
+                f.Controls.OfType(Of TextBox)().First().Text = InputAnswer
+                DirectCast(If(InputAnswer = "", f.CancelButton, f.AcceptButton), Button).PerformClick()
             End If
         Next
     End Sub
@@ -112,7 +112,7 @@ Public NotInheritable Class ProgramHarness
         Return OnUi(Function() Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible))
     End Function
 
-    Private Shared Sub Run(file As String, args As String)
+    Public Shared Sub Run(file As String, args As String)
         Dim psi As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
         Using p = Process.Start(psi)
             Dim output = p.StandardOutput.ReadToEnd() & p.StandardError.ReadToEnd()
