@@ -1691,7 +1691,11 @@ IniFehler:
         start.FileName = CommonAppDataFolder
         start.WindowStyle = ProcessWindowStyle.Normal
 
-        Dim proc As Process = Process.Start(start)
+        ' Opening a folder fails where no program is registered for it; the hint is shown anyway.
+        Try
+            Dim proc As Process = Process.Start(start)
+        Catch ex As Exception
+        End Try
 
         MessageBox.Show(Meldung, "Datensicherung",
         MessageBoxButtons.OK,
