@@ -188,9 +188,9 @@ Public Class FrmFeedback
         HshtblSendeProtokolle.Clear()
         If DGVProtokolle.Rows.Count > 0 Then
             For Each row As DataGridViewRow In DGVProtokolle.Rows
-                ' The check box column uses 1 and 0 as its values. CInt of an empty cell, as in
-                ' the new-row placeholder, gives 0, which counts as unchecked.
-                If CInt(row.Cells(0).Value) = 1 Then
+                ' The check box column uses 1 and 0 as its values (a ticked box may also hold True,
+                ' as under Mono). An empty cell, as in the new-row placeholder, counts as unchecked.
+                If CBool(row.Cells(0).Value) Then
                     tmpAnzahlProtokolle += 1
                     ' Keys are file names from a single directory, so they are unique and Add
                     ' cannot hit a duplicate key.

@@ -36,6 +36,7 @@ Partial Class FrmHauptform
         Me.ToolStripMenuItemAufNeueProgrammversionPrüfen = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItemChangeLogNeuerungenAnsehen = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItemInfo = New System.Windows.Forms.ToolStripMenuItem()
+        Me.AnrToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.StatusStrip = New System.Windows.Forms.StatusStrip()
         Me.ToolStripStatusLabelUhrzeit = New System.Windows.Forms.ToolStripStatusLabel()
         Me.lblToolStripStatusAnmeldestatuslabel = New System.Windows.Forms.ToolStripStatusLabel()
@@ -92,7 +93,7 @@ Partial Class FrmHauptform
         '
         'ToolStripMenuItemFragezeichen
         '
-        Me.ToolStripMenuItemFragezeichen.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItemFernwartungStarten, Me.ToolStripMenuItemHilfedateiÖffnen, Me.ToolStripMenuItemProtokollordnerÖffnen, Me.ToolStripMenuItemAufNeueProgrammversionPrüfen, Me.ToolStripMenuItemChangeLogNeuerungenAnsehen, Me.ToolStripMenuItemInfo})
+        Me.ToolStripMenuItemFragezeichen.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItemFernwartungStarten, Me.ToolStripMenuItemHilfedateiÖffnen, Me.ToolStripMenuItemProtokollordnerÖffnen, Me.ToolStripMenuItemAufNeueProgrammversionPrüfen, Me.ToolStripMenuItemChangeLogNeuerungenAnsehen, Me.AnrToolStripMenuItem, Me.ToolStripMenuItemInfo})
         Me.ToolStripMenuItemFragezeichen.Name = "ToolStripMenuItemFragezeichen"
         Me.ToolStripMenuItemFragezeichen.Size = New System.Drawing.Size(24, 20)
         Me.ToolStripMenuItemFragezeichen.Text = "?"
@@ -138,6 +139,12 @@ Partial Class FrmHauptform
         Me.ToolStripMenuItemInfo.Name = "ToolStripMenuItemInfo"
         Me.ToolStripMenuItemInfo.Size = New System.Drawing.Size(259, 22)
         Me.ToolStripMenuItemInfo.Text = "Info"
+        '
+        'AnrToolStripMenuItem
+        '
+        Me.AnrToolStripMenuItem.Name = "AnrToolStripMenuItem"
+        Me.AnrToolStripMenuItem.Size = New System.Drawing.Size(259, 22)
+        Me.AnrToolStripMenuItem.Text = "&Anregungen / Wünsche / Probleme"
         '
         'StatusStrip
         '
@@ -288,6 +295,7 @@ Partial Class FrmHauptform
     Friend WithEvents ToolStripMenuItemAufNeueProgrammversionPrüfen As ToolStripMenuItem
     Friend WithEvents ToolStripMenuItemChangeLogNeuerungenAnsehen As ToolStripMenuItem
     Friend WithEvents ToolStripMenuItemProtokollordnerÖffnen As ToolStripMenuItem
+    Friend WithEvents AnrToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents StatusStrip As StatusStrip
     Friend WithEvents ToolStripStatusLabelUhrzeit As ToolStripStatusLabel
     Friend WithEvents lblToolStripStatusAnmeldestatuslabel As ToolStripStatusLabel

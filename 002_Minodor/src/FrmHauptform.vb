@@ -55,7 +55,7 @@ Public Class FrmHauptform
         End Try
     End Sub
 
-    Private Sub AnrToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub AnrToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AnrToolStripMenuItem.Click
         FeedbackReceiver.SMTPEmpfaenger = "info@vendor.example"
         FrmFeedback.Show()
         FrmFeedback.BringToFront()

@@ -1116,7 +1116,7 @@ Module mdlChilkat
                 ChilkatZIP_Unlocked = True
             Else
                 If IsNothing(mdlAllgemein.Protokoll) = False Then
-                    mdlAllgemein.Protokoll.WriteErrorEntry("---Fehler beim Initialisieren des Chilkat Zip Moduls: " & ChilkatFTP.LastErrorText)
+                    mdlAllgemein.Protokoll.WriteErrorEntry("---Fehler beim Initialisieren des Chilkat Zip Moduls: " & ChilkatZIP.LastErrorText)
                 End If
                 Return False
             End If

@@ -56,6 +56,7 @@ Public Class LoginTests
         Assert.Equal("Minodor - Mandant: 1", ProgramHarness.OnUi(Function() main.Text))
         Assert.Equal("Keine Lizenz gefunden - DEMOVERSION", ProgramHarness.OnUi(Function() main.lblToolStripStatusLizenzende.Text))
         Assert.Equal("RD 7.0.7000", ProgramHarness.OnUi(Function() main.lblToolStripStatusBPversion.Text))
+        Assert.Equal("ANGEMELDET,SUPER", ProgramHarness.OnUi(Function() main.lblToolStripStatusAnmeldestatus.Text))
         Assert.NotNull(Minodor.mdlBPKonstVorgangArchiv.BPVorgangArchiv)
         Assert.False(ProgramHarness.OnUi(Function() login.Visible))
     End Sub

@@ -12,6 +12,7 @@
 //         <Table Name="..." Bez="...">                        DataSetInfos(Name)
 //           <Field Name="..." FieldType="..." Size="..." Info="..."
 //                  IsCalcField="0|1" CanAccess="0|1" ValidChars="..."/>
+//           <Field Name="..." FieldType="DataSet"/>            a nested table as the ERP lists it among the fields
 //           <Index Name="..." Info="..." Fields="Field1;Field2"/>     the first index is the default order
 //           <Table Name="...">...</Table>                     nested table: fields and indexes only
 //           <Record Field1="value" ...>                       one row; a missing attribute is Null
