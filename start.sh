@@ -23,6 +23,7 @@ else
     rm -f "$datadir/Datenbank/Minodor.INI"
     [ -f "$datadir/Datenbank/Minodor.FDB" ] || bash 002_Minodor/createdb.sh "$datadir/Datenbank/Minodor.FDB" || exit 1
 fi
+mkdir -p "$datadir/XSD" && cp 002_Minodor/src/XSD/instat6.2.xsd "$datadir/XSD/"
 if [ -z "${DISPLAY:-}" ]; then
     Xvfb :77 -screen 0 1280x1024x24 >/dev/null 2>&1 &
     export DISPLAY=:77

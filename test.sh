@@ -7,9 +7,10 @@ export MONO_IOMAP=all LANG=de_DE.UTF-8
 dotnet build -nologo -v q 002_Minodor/tests/Minodor.Tests.vbproj || exit 1
 runner=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net48
 cp "$runner"/xunit.* bin/Tests/
-Xvfb :78 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+d=78; while [ -e /tmp/.X$d-lock ]; do d=$((d + 1)); done
+Xvfb :$d -screen 0 1280x1024x24 >/dev/null 2>&1 &
 xvfb=$!
-export DISPLAY=:78
+export DISPLAY=:$d
 sleep 1
 mono bin/Tests/xunit.console.exe bin/Tests/Minodor.Tests.dll -noshadow -parallel none -nologo "$@" 2>&1 | tee /tmp/minodor-tests.log
 rc=${PIPESTATUS[0]}

@@ -211,6 +211,7 @@ Partial Public Class FrmAuswertung
         TxtProtokoll.Visible = True
         LblFortschritt.Visible = True
 
+        Abbruch_geklickt = False
         BGWAuswertung.RunWorkerAsync()
 
         ' Wait here until the worker has finished, so the report steps below only read work tables
@@ -378,8 +379,9 @@ Partial Public Class FrmAuswertung
 
 
         ' A count stays 0 when its output type was not selected, so this message also covers runs
-        ' where only one type was selected and that one produced no records.
-        If exportcount = 0 And xmlcount = 0 Then
+        ' where only one type was selected and that one produced no records. The XML export
+        ' returns -1 when there was no record to write.
+        If exportcount = 0 And xmlcount <= 0 Then
             Meldung = "Es konnten keine gültige Meldungen gefunden werden." + vbNewLine +
                 "Prüfen Sie das Protokoll, wenn Sie der Meinung sind, dass das so nicht stimmen kann."
             If ArtikelfehlerAnzahl = 0 Then

@@ -860,8 +860,9 @@ Partial Public Class FrmAuswertung
                                             'Das Vorgehen ist recht sportlich. Ist das Artikelatom nicht gefunden, wird die übernahme in die ARTIKELMELDUNG hier verweigert.. simple as that
                                             blnStattistischeWarennummer = True
                                             ' A line whose article number is not in the article
-                                            ' table is logged and produces no MELDUNG row. It is
-                                            ' not counted toward the demo limit either.
+                                            ' table is logged and produces no MELDUNG row, only an
+                                            ' ARTIKELFEHLER row with these flags. It is not counted
+                                            ' toward the demo limit either.
                                             blnUrsprungsland = True
                                             blnUrsprungsregion = True
                                             blnGewicht = True
@@ -1154,10 +1155,12 @@ Partial Public Class FrmAuswertung
                                             ' are not counted.
                                             intCntPositions += 1
 
+                                        End If
 ExportArtikelFehler:
                                             ' This point is reached for every included line,
                                             ' either after the MELDUNG insert or directly through
-                                            ' the jump. An ARTIKELFEHLER row therefore comes in
+                                            ' the jump, and for a line whose article is missing in
+                                            ' the ERP. An ARTIKELFEHLER row therefore comes in
                                             ' addition to the MELDUNG row, not instead of it. One
                                             ' row is written per faulty line, so an article used
                                             ' in several lines or documents gets several rows.
@@ -1211,7 +1214,6 @@ ExportArtikelFehler:
                                                 hashARTIKELFEHLER.Add("FEHLERINFO", strFehlerInfo)
                                                 FBSQL_UpdateOrInsert_Hash(FBSQLUorI_ENUM.INSERT, "ARTIKELFEHLER", hashARTIKELFEHLER, "")
                                             End If
-                                        End If
                                     Next
                                     intModelCnt_VorgangPos += 1
                                 Loop
@@ -1887,6 +1889,7 @@ ExportArtikelFehler:
 
                                             intCntPositionsImport += 1
 
+                                        End If
 ImportArtikelFehler:
                                             ' The import pass has no UStIdNr check, so blnUstDidNr
                                             ' is not part of this condition and no note is
@@ -1926,7 +1929,6 @@ ImportArtikelFehler:
                                                 hashARTIKELFEHLER.Add("FEHLERINFO", strFehlerInfo)
                                                 FBSQL_UpdateOrInsert_Hash(FBSQLUorI_ENUM.INSERT, "ARTIKELFEHLER", hashARTIKELFEHLER, "")
                                             End If
-                                        End If
                                     Next
                                     intModelCnt_VorgangPos += 1
                                 Loop

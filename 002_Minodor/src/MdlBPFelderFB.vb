@@ -107,12 +107,12 @@ Module MdlBPFelderFB
         Dim TabAnzahl As Integer
         Dim cmd As String
 
-        cmd = "Select Changetime from BPFelder where bpfelder.tabelle='COMPUSOFT' and bpfelder.Feldname='EinlesenBeginn';"
+        cmd = "Select Changetime from BPFelder where bpfelder.tabelle='ALLEREX' and bpfelder.Feldname='EinlesenBeginn';"
         ' The two defaults differ on purpose. With no begin row the 1901 sentinel means "never
         ' read". With a begin row but no end row, the end defaults to 1.1.1900, so begin > end and
         ' the read counts as aborted.
         Dim Beginndatum As Date = mdlFBDatenbank.FBGetOneDateValue(cmd, CDate("01.01.1901"), Nothing)
-        cmd = "Select Changetime from BPFelder where bpfelder.tabelle='COMPUSOFT' and bpfelder.Feldname='EinlesenEnde';"
+        cmd = "Select Changetime from BPFelder where bpfelder.tabelle='ALLEREX' and bpfelder.Feldname='EinlesenEnde';"
         Dim Endedatum As Date = mdlFBDatenbank.FBGetOneDateValue(cmd, #1/1/1900#, Nothing)
         If Beginndatum = CDate("01.01.1901") Then
             Meldung = "Die Liste mit den büro+ Feldern wurde noch gar nicht eingelesen!"
@@ -122,7 +122,7 @@ Module MdlBPFelderFB
             mdlAllgemein.Protokoll.WriteErrorEntry(Meldung)
         Else
             Dim Versionstring As String
-            cmd = "Select Feldbeschreibung from BPFelder where bpfelder.tabelle='COMPUSOFT' and bpfelder.Feldname='BPVERSION';"
+            cmd = "Select Feldbeschreibung from BPFelder where bpfelder.tabelle='ALLEREX' and bpfelder.Feldname='BPVERSION';"
             ' The sentinel tells a missing BPVERSION row apart from a row with a different
             ' version.
             Versionstring = mdlFBDatenbank.FBGetOneStringValue(cmd, "FEHLERFEHLERFEHLER", Nothing)

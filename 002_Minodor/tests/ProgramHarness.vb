@@ -123,7 +123,7 @@ Public NotInheritable Class ProgramHarness
 
     ''' <summary>
     ''' The data folder as the program derives it (Protokolldatei_erstellen), with a new, empty
-    ''' embedded database from the shipped schema and no INI file.
+    ''' embedded database from the shipped schema, no INI file, and the shipped INSTAT schema.
     ''' </summary>
     Public Shared Function FreshDatabase() As String
         Minodor.CSProgrammName = "Minodor"
@@ -132,6 +132,8 @@ Public NotInheritable Class ProgramHarness
         Directory.CreateDirectory(folder)
         File.Delete(Path.Combine(folder, "Minodor.INI"))
         Run("bash", """" & Path.Combine(StartTests.RepoRoot, "002_Minodor", "createdb.sh") & """ -f """ & Path.Combine(folder, "Minodor.FDB") & """")
+        Directory.CreateDirectory(Path.Combine(Minodor.CommonAppDataFolder, "XSD"))
+        File.Copy(Path.Combine(StartTests.RepoRoot, "002_Minodor", "src", "XSD", "instat6.2.xsd"), Path.Combine(Minodor.CommonAppDataFolder, "XSD", "instat6.2.xsd"), True)
         Return folder
     End Function
 
