@@ -143,7 +143,7 @@ Public Class FrmFormelAssistent
     End Sub
 
 
-    Private Sub TxtFXFormel_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub TxtFXFormel_KeyDown(sender As Object, e As KeyEventArgs) Handles TxtFXFormel.KeyDown
         If e.KeyCode = Keys.F2 Or e.KeyCode = Keys.F3 Then
             FrmFeldlupe.txtFeld.Text = TxtFXFormel.Text
             FrmFeldlupe.Text = "Formel für Feldzuweisung, ob ein Vorgang überhaupt geprüft wird."

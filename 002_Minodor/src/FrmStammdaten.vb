@@ -328,6 +328,9 @@ Public Class FrmStammdaten
         NumberOfRecordsRead = 0
         gelesenerBlock = 0
         keineDoppelten.Clear()
+        ' The loop below replaces the List & Label variables with article fields, so the sample
+        ' document of the Waren pages must be read again.
+        BP_LL_Datensatzfelder_Eingelesen = ""
         ' Any active range is removed so the check covers all articles, not a filtered subset. The
         ' read then starts at the first record.
         If BPArtikel.IsRanged() Then

@@ -65,7 +65,7 @@ Public Class FrmWarenimport
         For Each ctl As System.Windows.Forms.Control In AlleControls
             If ctl.Name.ToUpper.StartsWith("TXTIMPORT") Then
                 AddHandler ctl.GotFocus, AddressOf FeldGotFocus
-                AddHandler ctl.GotFocus, AddressOf FeldLostFocus
+                AddHandler ctl.LostFocus, AddressOf FeldLostFocus
                 AddHandler ctl.KeyDown, AddressOf FeldKeyDown
                 AddHandler ctl.TextChanged, AddressOf FeldTextChanged
             End If
@@ -941,7 +941,7 @@ Fehler:
     End Sub
 
     Private Sub FeldLostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If CType(sender, System.Windows.Forms.TextBox).Name.ToUpper.StartsWith("TXTimport") _
+        If CType(sender, System.Windows.Forms.TextBox).Name.ToUpper.StartsWith("TXTIMPORT") _
            AndAlso CType(sender, System.Windows.Forms.TextBox).Enabled Then
             Dim LLUsedIdentifierList As String
 

@@ -157,7 +157,8 @@ Public NotInheritable Class ProgramHarness
 
     ''' <summary>A fresh database, the ERP registered, and a login with the right password (demo).</summary>
     Public Shared Function LoggedIn() As Minodor.FrmHauptform
-        Dim main = OpenForm(Of Minodor.FrmHauptform)()
+        ' Logged in already: the main form exists (hidden while the settings window is open).
+        Dim main = OnUi(Function() Application.OpenForms.OfType(Of Minodor.FrmHauptform)().FirstOrDefault())
         If main IsNot Nothing Then Return main
         FreshDatabase()
         InstallErp()
