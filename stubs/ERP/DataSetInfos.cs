@@ -130,48 +130,36 @@ namespace WelbeVex
         public IAutoIndexFieldInfos IndexFields => new AutoIndexFieldInfosClass(app, this, def.Fields.Select(f => new AutoFieldInfoClass(app, this, f)));
     }
 
-    public class AutoFieldInfosClass : AutoFieldInfos
+    // The info collections: their owner and their items, in order.
+    public abstract class InfoList<T>
     {
         private readonly ApplicationClass app;
         private readonly IAutoBase parent;
-        private readonly List<AutoFieldInfoClass> items;
-        internal AutoFieldInfosClass(ApplicationClass app, IAutoBase parent, IEnumerable<AutoFieldInfoClass> items) { this.app = app; this.parent = parent; this.items = items.ToList(); }
+        private readonly List<T> items;
+        internal InfoList(ApplicationClass app, IAutoBase parent, IEnumerable<T> items) { this.app = app; this.parent = parent; this.items = items.ToList(); }
         public IAutoApplication Application => app;
         public IAutoBase Parent => parent;
         public IEnumerator GetEnumerator() => items.GetEnumerator();
     }
 
-    public class AutoIndexInfosClass : AutoIndexInfos
+    public class AutoFieldInfosClass : InfoList<AutoFieldInfoClass>, AutoFieldInfos
     {
-        private readonly ApplicationClass app;
-        private readonly IAutoBase parent;
-        private readonly List<AutoIndexInfoClass> items;
-        internal AutoIndexInfosClass(ApplicationClass app, IAutoBase parent, IEnumerable<AutoIndexInfoClass> items) { this.app = app; this.parent = parent; this.items = items.ToList(); }
-        public IAutoApplication Application => app;
-        public IAutoBase Parent => parent;
-        public IEnumerator GetEnumerator() => items.GetEnumerator();
+        internal AutoFieldInfosClass(ApplicationClass app, IAutoBase parent, IEnumerable<AutoFieldInfoClass> items) : base(app, parent, items) { }
     }
 
-    public class AutoIndexFieldInfosClass : IAutoIndexFieldInfos
+    public class AutoIndexInfosClass : InfoList<AutoIndexInfoClass>, AutoIndexInfos
     {
-        private readonly ApplicationClass app;
-        private readonly IAutoBase parent;
-        private readonly List<AutoFieldInfoClass> items;
-        internal AutoIndexFieldInfosClass(ApplicationClass app, IAutoBase parent, IEnumerable<AutoFieldInfoClass> items) { this.app = app; this.parent = parent; this.items = items.ToList(); }
-        public IAutoApplication Application => app;
-        public IAutoBase Parent => parent;
-        public IEnumerator GetEnumerator() => items.GetEnumerator();
+        internal AutoIndexInfosClass(ApplicationClass app, IAutoBase parent, IEnumerable<AutoIndexInfoClass> items) : base(app, parent, items) { }
     }
 
-    public class AutoNestedDataSetInfosClass : AutoNestedDataSetInfos
+    public class AutoIndexFieldInfosClass : InfoList<AutoFieldInfoClass>, IAutoIndexFieldInfos
     {
-        private readonly ApplicationClass app;
-        private readonly IAutoBase parent;
-        private readonly List<AutoDataSetInfoClass> items;
-        internal AutoNestedDataSetInfosClass(ApplicationClass app, IAutoBase parent, IEnumerable<AutoDataSetInfoClass> items) { this.app = app; this.parent = parent; this.items = items.ToList(); }
-        public IAutoApplication Application => app;
-        public IAutoBase Parent => parent;
-        public IEnumerator GetEnumerator() => items.GetEnumerator();
+        internal AutoIndexFieldInfosClass(ApplicationClass app, IAutoBase parent, IEnumerable<AutoFieldInfoClass> items) : base(app, parent, items) { }
+    }
+
+    public class AutoNestedDataSetInfosClass : InfoList<AutoDataSetInfoClass>, AutoNestedDataSetInfos
+    {
+        internal AutoNestedDataSetInfosClass(ApplicationClass app, IAutoBase parent, IEnumerable<AutoDataSetInfoClass> items) : base(app, parent, items) { }
     }
 
     // Default-member lookup of the collections: by name ignoring case, or by 0-based position.
