@@ -25,7 +25,7 @@ else
 fi
 mkdir -p "$datadir/XSD" && cp 002_Minodor/src/XSD/instat6.2.xsd "$datadir/XSD/"
 if [ -z "${DISPLAY:-}" ]; then
-    Xvfb :77 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+    Xvfb :77 -screen 0 1920x1200x24 >/dev/null 2>&1 &
     export DISPLAY=:77
     sleep 1
 fi

@@ -20,9 +20,13 @@ Public Class FrmEinstReorgFBSql
             Exit Sub
         End If
 
-        pi.FileName = txtSQL_FBCSVExportOrdner.Text
-        pi.WindowStyle = ProcessWindowStyle.Normal
-        Process.Start(pi)
+        Try
+            pi.FileName = txtSQL_FBCSVExportOrdner.Text
+            pi.WindowStyle = ProcessWindowStyle.Normal
+            Process.Start(pi)
+        Catch ex As Exception
+
+        End Try
     End Sub
 
     Private Sub FrmEinstReorgFBSql_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -588,7 +588,11 @@ NaechsterDatensatz:
             append:=False
         )
         ' The report opens in the program associated with .txt files.
-        System.Diagnostics.Process.Start(New ProcessStartInfo With {.FileName = filepath, .WindowStyle = ProcessWindowStyle.Normal})
+        Try
+            System.Diagnostics.Process.Start(New ProcessStartInfo With {.FileName = filepath, .WindowStyle = ProcessWindowStyle.Normal})
+        Catch ex As Exception
+
+        End Try
     End Sub
 
     Private Sub CmdErsetzen_Click(sender As Object, e As EventArgs) Handles CmdErsetzen.Click

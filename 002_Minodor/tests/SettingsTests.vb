@@ -113,8 +113,9 @@ Public Class SettingsTests
     <Fact>
     Public Sub DbViewBrowsesExportsCsvAndRunsSqlLinesAfterSecondUnlock()
         Dim hub = OpenHub()
-        DoubleClickAndType(hub.PBoxCS)
-        Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.OpenForm(Of Minodor.FrmPasswordInputBox)() Is Nothing))
+        ' The handler unlocks after the dialog has closed and disposes the dialog last.
+        Dim box = DoubleClickAndType(hub.PBoxCS)
+        Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.OnUi(Function() box.IsDisposed)))
         Dim v = Page(Of Minodor.FrmEinstReorgFBSql)(hub.CmdFBDBView)
 
         ' Browser: first 3 rows after skipping 2 (double-click on the limit button).
@@ -139,6 +140,8 @@ Public Class SettingsTests
         Assert.Equal(4, lines.Length)
         Assert.StartsWith("ID(Int64);PARANAME(String", lines(0).TrimStart(ChrW(&HFEFF)))
         Assert.Contains("korrekt exportiert", ProgramHarness.MessagesText())
+        ' Opening the folder fails under Mono; the page stays usable.
+        ProgramHarness.OnUi(Sub() v.CmdcsvOrdnerÖffnen.PerformClick())
 
         ' SQL lines: refused while locked, executed after the second unlock.
         ProgramHarness.OnUi(Sub() v.TC_FBSQL.SelectedTab = v.TP_FBSQLStatement)

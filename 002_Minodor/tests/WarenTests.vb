@@ -156,13 +156,12 @@ Public Class WarenTests
         Dim folder = Path.Combine(Minodor.CommonAppDataFolder, "Auswertungen")
         File.Delete(Path.Combine(folder, "Artikelprüfung.txt"))
         ProgramHarness.OnUi(Sub() s.CmdFehlerExcel.PerformClick())
-        Try
-            ' The text list is then opened with the program for .txt files, which may not exist here.
-            ProgramHarness.OnUi(Sub() s.cmdFehlerNotepad.PerformClick())
-        Catch ex As Exception
-        End Try
+        ' The text list is then opened with the program for .txt files; where none can be started
+        ' (Mono here), the program goes on.
+        ProgramHarness.OnUi(Sub() s.cmdFehlerNotepad.PerformClick())
         Assert.Equal({"ARTIKELNUMMER,INTRASTATNUMMER", "1001,73181630"}, File.ReadAllLines(Path.Combine(folder, "Artikelprüfung.CSV")).Select(Function(l) l.TrimStart(ChrW(&HFEFF))))
         Assert.Matches("1001 +X +73181630", File.ReadAllText(Path.Combine(folder, "Artikelprüfung.txt")))
+        Assert.True(ProgramHarness.OnUi(Function() s.Visible AndAlso hub.Visible AndAlso Minodor.Einstform Is s))
         ProgramHarness.OnUi(Sub() hub.CmdExit.PerformClick())
     End Sub
 
