@@ -12,7 +12,7 @@ Public Class SettingsTests
 
     ' Test helper: closes a hub left open, then (after setup, if given) opens the hub from the main
     ' menu and waits for the Parameter page that its Shown event opens.
-    Private Shared Function OpenHub(Optional setup As Action = Nothing) As Minodor.FrmEinstAllgemein
+    Friend Shared Function OpenHub(Optional setup As Action = Nothing) As Minodor.FrmEinstAllgemein
         ProgramHarness.OnUi(Sub()
                                 For Each f In Application.OpenForms.OfType(Of Minodor.FrmEinstAllgemein)().ToList()
                                     f.Close()
@@ -26,7 +26,7 @@ Public Class SettingsTests
         Return ProgramHarness.OpenForm(Of Minodor.FrmEinstAllgemein)()
     End Function
 
-    Private Shared Function Page(Of T As Form)(button As Button) As T
+    Friend Shared Function Page(Of T As Form)(button As Button) As T
         ProgramHarness.OnUi(Sub() button.PerformClick())
         Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.OnUi(Function() TypeOf Minodor.Einstform Is T AndAlso Minodor.Einstform.Visible)), ProgramHarness.MessagesText())
         Return ProgramHarness.OnUi(Function() CType(Minodor.Einstform, T))

@@ -12,17 +12,8 @@ Public Class WarenTests
     ' Test helper: opens the hub from the main menu (closing one left open) and reads the ERP
     ' fields in, which the Waren pages and the article check need.
     Private Shared Function OpenHub() As Minodor.FrmEinstAllgemein
-        ProgramHarness.OnUi(Sub()
-                                For Each f In Application.OpenForms.OfType(Of Minodor.FrmEinstAllgemein)().ToList()
-                                    f.Close()
-                                Next
-                            End Sub)
-        Dim main = ProgramHarness.LoggedIn()
-        ProgramHarness.ClearMessages()
-        ProgramHarness.OnUi(Sub() main.ToolStripMenuItemKonfigurationEinstellungen.PerformClick())
-        Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.OnUi(Function() TypeOf Minodor.Einstform Is Minodor.FrmParameter AndAlso Minodor.Einstform.Visible)))
-        Dim hub = ProgramHarness.OpenForm(Of Minodor.FrmEinstAllgemein)()
-        Dim b = Page(Of Minodor.FrmEinstAllgBPFelder)(hub, hub.CmdBPFelder)
+        Dim hub = SettingsTests.OpenHub()
+        Dim b = SettingsTests.Page(Of Minodor.FrmEinstAllgBPFelder)(hub.CmdBPFelder)
         ProgramHarness.OnUi(Sub() b.cmdBPFelderNeuEinlesen.PerformClick())
         Return hub
     End Function
@@ -32,12 +23,6 @@ Public Class WarenTests
         Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.MessagesText().Contains(text)), ProgramHarness.MessagesText())
         Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.OnUi(Function() Not Application.OpenForms.Cast(Of Form)().Any(Function(f) f.Modal AndAlso f.Visible))))
     End Sub
-
-    Private Shared Function Page(Of T As Form)(hub As Minodor.FrmEinstAllgemein, button As Button) As T
-        ProgramHarness.OnUi(Sub() button.PerformClick())
-        Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.OnUi(Function() TypeOf Minodor.Einstform Is T AndAlso Minodor.Einstform.Visible)), ProgramHarness.MessagesText())
-        Return ProgramHarness.OnUi(Function() CType(Minodor.Einstform, T))
-    End Function
 
     ' Test helper: answers the next modal form of the type named (file dialog, formula editor) on the UI
     ' thread with fill, which closes it.
@@ -73,7 +58,7 @@ Public Class WarenTests
     End Sub
 
     Private Shared Function Stammdaten(hub As Minodor.FrmEinstAllgemein) As Minodor.FrmStammdaten
-        Dim s = Page(Of Minodor.FrmStammdaten)(hub, hub.CmdStammdaten)
+        Dim s = SettingsTests.Page(Of Minodor.FrmStammdaten)(hub.CmdStammdaten)
         ProgramHarness.Answers.Enqueue(DialogResult.Yes)
         ProgramHarness.Answers.Enqueue(DialogResult.Yes)
         ChooseFile(MasterFile)
@@ -95,12 +80,12 @@ Public Class WarenTests
     End Sub
 
     ' Test helper: the export or import page with line zeile of document RE240501 as sample.
-    Private Shared Function WarenPage(Of T As Form)(hub As Minodor.FrmEinstAllgemein, button As Button, Optional zeile As Integer = 1) As T
+    Private Shared Function WarenPage(Of T As Form)(button As Button, Optional zeile As Integer = 1) As T
         ProgramHarness.OnUi(Sub()
                                 Minodor.FBSetProgrammParameter("VorschauDemoBelegNr", Minodor.FBProgramParameterType.STRING, "")
                                 Minodor.FBSetProgrammParameter("VorschauDemoPosNr", Minodor.FBProgramParameterType.STRING, "")
                             End Sub)
-        Dim p = Page(Of T)(hub, button)
+        Dim p = SettingsTests.Page(Of T)(button)
         Dim beleg = ProgramHarness.OnUi(Function() CType(p.Controls.Find("ComboVorschauDemoBelegNr", True).Single(), ComboBox))
         Dim pos = ProgramHarness.OnUi(Function() CType(p.Controls.Find("ComboVorschauDemoPosNr", True).Single(), ComboBox))
         ProgramHarness.OnUi(Sub() beleg.Text = "RE240501")
@@ -169,7 +154,7 @@ Public Class WarenTests
     Public Sub ReplacingANumberWritesItIntoTheErpArticles()
         SetExportFormulas()
         Dim hub = OpenHub()
-        Dim s = Page(Of Minodor.FrmStammdaten)(hub, hub.CmdStammdaten)
+        Dim s = SettingsTests.Page(Of Minodor.FrmStammdaten)(hub.CmdStammdaten)
         Dim replace = Sub(alt As String, neu As String)
                           ProgramHarness.ClearMessages()
                           ProgramHarness.Answers.Enqueue(DialogResult.Yes)
@@ -201,7 +186,7 @@ Public Class WarenTests
     <Fact>
     Public Sub FxEditorStoresTheFormulaWithItsUsedListAndShowsItsPreview()
         Dim hub = OpenHub()
-        Dim p = WarenPage(Of Minodor.FrmWarenexport)(hub, hub.CmdWarenExport)
+        Dim p = WarenPage(Of Minodor.FrmWarenexport)(hub.CmdWarenExport)
         ProgramHarness.OnUi(Sub() Minodor.FBSetProgrammParameter("Export_StatWarNr_USED", Minodor.FBProgramParameterType.STRING, ""))
         EditFormula("NullSafe(ARTIKEL.Sel01)")
         ProgramHarness.OnUi(Sub() p.CmdExport_StatWarNr.PerformClick())
@@ -211,7 +196,7 @@ Public Class WarenTests
         Assert.Equal("73181568", ProgramHarness.OnUi(Function() p.LblVorschau.Text))
         Assert.StartsWith("Geben Sie hier das Feld an, in dem die stat. Warennummer steht.", ProgramHarness.OnUi(Function() p.LblHinweis.Text))
         ' Leaving the page stores the formula itself.
-        Page(Of Minodor.FrmParameter)(hub, hub.CmdParameter)
+        SettingsTests.Page(Of Minodor.FrmParameter)(hub.CmdParameter)
         Assert.Equal("NullSafe(ARTIKEL.Sel01)", ProgramHarness.OnUi(Function() Minodor.FBGetProgrammParameter("Export_StatWarNr", Minodor.FBProgramParameterType.STRING)))
         ProgramHarness.OnUi(Sub() hub.CmdExit.PerformClick())
     End Sub
@@ -219,7 +204,7 @@ Public Class WarenTests
     <Fact>
     Public Sub FormelAssistentBuildsTheConditionFromTheCheckedTypesAndCountries()
         Dim hub = OpenHub()
-        Dim p = WarenPage(Of Minodor.FrmWarenexport)(hub, hub.CmdWarenExport)
+        Dim p = WarenPage(Of Minodor.FrmWarenexport)(hub.CmdWarenExport)
         ProgramHarness.OnUi(Sub() p.CMDExport_Magic_Vorgangbedingung.PerformClick())
         Dim a = ProgramHarness.OpenForm(Of Minodor.FrmFormelAssistent)()
         Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.OnUi(Function() a.MultiListLänder.Items.Count > 0)))
@@ -254,7 +239,7 @@ Public Class WarenTests
     <Fact>
     Public Sub F2InTheAssistantsFormulaOpensTheFeldlupeAndTakesItsText()
         Dim hub = OpenHub()
-        Dim p = Page(Of Minodor.FrmWarenexport)(hub, hub.CmdWarenExport)
+        Dim p = SettingsTests.Page(Of Minodor.FrmWarenexport)(hub.CmdWarenExport)
         ProgramHarness.OnUi(Sub() p.CMDExport_Magic_Vorgangbedingung.PerformClick())
         Dim a = ProgramHarness.OpenForm(Of Minodor.FrmFormelAssistent)()
         AnswerModal("FrmFeldlupe", Sub(f)
@@ -272,7 +257,7 @@ Public Class WarenTests
     <Fact>
     Public Sub ImportPageStoresTheUsedListOfATypedFormulaWhenTheBoxIsLeft()
         Dim hub = OpenHub()
-        Dim p = WarenPage(Of Minodor.FrmWarenimport)(hub, hub.CmdWarenImport)
+        Dim p = WarenPage(Of Minodor.FrmWarenimport)(hub.CmdWarenImport)
         ProgramHarness.OnUi(Sub() Minodor.FBSetProgrammParameter("Import_Gewicht_USED", Minodor.FBProgramParameterType.STRING, ""))
         ProgramHarness.OnUi(Sub()
                                 p.TxtImport_Gewicht.Focus()
@@ -287,13 +272,13 @@ Public Class WarenTests
     Public Sub AfterTheArticleCheckTheWarenPagesReadTheirSampleAgain()
         SetExportFormulas()
         Dim hub = OpenHub()
-        WarenPage(Of Minodor.FrmWarenexport)(hub, hub.CmdWarenExport)
-        Dim s = Page(Of Minodor.FrmStammdaten)(hub, hub.CmdStammdaten)
+        WarenPage(Of Minodor.FrmWarenexport)(hub.CmdWarenExport)
+        Dim s = SettingsTests.Page(Of Minodor.FrmStammdaten)(hub.CmdStammdaten)
         ProgramHarness.Answers.Enqueue(DialogResult.Yes)
         ProgramHarness.PostUi(Sub() s.cmdPruefen.PerformClick())
         Answered("Alle Daten geprüft.")
         ' The check leaves the last article's fields in the variables; the page shows article 1000 again.
-        Dim p = WarenPage(Of Minodor.FrmWarenexport)(hub, hub.CmdWarenExport)
+        Dim p = WarenPage(Of Minodor.FrmWarenexport)(hub.CmdWarenExport)
         ProgramHarness.OnUi(Sub()
                                 p.TxtExport_Gewicht.Focus()
                                 p.TxtExport_StatWarNr.Focus()
@@ -308,7 +293,7 @@ Public Class WarenTests
     Public Sub VorgabeCopiesTheDefaultWhoseNestedIfsOverSeveralLinesArePreviewed()
         Dim hub = OpenHub()
         ' Line 3 of RE240501 is article 2000, of type 90: not to be reported.
-        Dim p = WarenPage(Of Minodor.FrmWarenexport)(hub, hub.CmdWarenExport, 3)
+        Dim p = WarenPage(Of Minodor.FrmWarenexport)(hub.CmdWarenExport, 3)
         ProgramHarness.OnUi(Sub()
                                 p.TxtExport_StatWarNr.Text = "NullSafe(ARTIKEL.Sel01)"
                                 p.TxtExport_ArtikelNichtMelden.Focus()
@@ -324,7 +309,7 @@ Public Class WarenTests
     <Fact>
     Public Sub AnUnknownIdentifierMarksThePreviewAsFaulty()
         Dim hub = OpenHub()
-        Dim p = WarenPage(Of Minodor.FrmWarenexport)(hub, hub.CmdWarenExport)
+        Dim p = WarenPage(Of Minodor.FrmWarenexport)(hub.CmdWarenExport)
         ProgramHarness.OnUi(Sub()
                                 p.TxtExport_Gewicht.Text = "NullSafe(VORGANGPOSITIONARCHIV.Gewicht)"
                                 p.TxtExport_Gewicht.Focus()
