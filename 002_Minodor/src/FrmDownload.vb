@@ -642,9 +642,13 @@ HATTEN_FEHLER_2:
                 Catch exx As Exception
 
                 End Try
-                myProcess.StartInfo.FileName = System.IO.Path.GetDirectoryName(Ordner_der_Ausführungsdatei)
-                myProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
-                myProcess.Start()
+                Try
+                    myProcess.StartInfo.FileName = System.IO.Path.GetDirectoryName(Ordner_der_Ausführungsdatei)
+                    myProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+                    myProcess.Start()
+                Catch ex2 As Exception
+
+                End Try
             End Try
         End If
 

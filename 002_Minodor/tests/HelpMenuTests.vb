@@ -142,6 +142,25 @@ Public Class HelpMenuTests
         Assert.Contains("Downloaddatei kann nicht gefunden werden: https://www.allerex.example/Dateien/AllerexFernwartung.exe", CurrentLog())
     End Sub
 
+    <Fact>
+    Public Sub FernwartungThatCannotStartLeavesTheProgramUsable()
+        Dim main = ProgramHarness.LoggedIn()
+        ProgramHarness.ClearMessages()
+        Dim target = Path.Combine(Minodor.CommonAppDataFolder, "AllerexFernwartung.exe")
+        Using http As New LocalHttpServer, ping As New PingTargetHere
+            http.Add("/Dateien/AllerexFernwartung.exe", "Fernwartung")
+            http.Add(ChangeUrl, "V:4509 Alte Auswertung")
+            ' Waits for the menu action: the download dialog starts and closes itself.
+            ProgramHarness.OnUi(Sub() main.ToolStripMenuItemFernwartungStarten.PerformClick())
+            Assert.Contains("Die Fernwartung konnte nicht gestartet werden", CurrentLog())
+            Assert.True(File.Exists(target))
+            ' The program still answers its menu.
+            Assert.Equal("V:4509 Alte Auswertung", CloseUpdateDialog(OpenByMenu(Of Minodor.FrmCheckforUpdates)(Function(m) m.ToolStripMenuItemChangeLogNeuerungenAnsehen))(0))
+        End Using
+        Assert.True(ProgramHarness.OnUi(Function() main.Visible))
+        Assert.Equal("ANGEMELDET,SUPER", ProgramHarness.OnUi(Function() main.lblToolStripStatusAnmeldestatus.Text))
+    End Sub
+
     ' Test helper: Fernwartung first pings www.google.de; while this lives, that name is this
     ' machine (a line in /etc/hosts), as MINODOR_HTTP_HOST makes the downloads go here.
     Private NotInheritable Class PingTargetHere
