@@ -145,7 +145,6 @@ Public Class HelpMenuTests
     <Fact>
     Public Sub FernwartungThatCannotStartLeavesTheProgramUsable()
         Dim main = ProgramHarness.LoggedIn()
-        ProgramHarness.ClearMessages()
         Dim target = Path.Combine(Minodor.CommonAppDataFolder, "AllerexFernwartung.exe")
         Using http As New LocalHttpServer, ping As New PingTargetHere
             http.Add("/Dateien/AllerexFernwartung.exe", "Fernwartung")
