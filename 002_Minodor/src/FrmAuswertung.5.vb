@@ -146,7 +146,7 @@ Partial Public Class FrmAuswertung
             If CStr(DeutschlandRow("GESCHAEFTSART")) = "IM" Then
                 DeutschlandString = DeutschlandString & Chr(34) & Chr(34)
             Else
-                DeutschlandString = DeutschlandString & Chr(34) & CStr(DeutschlandRow("USTDIDNR")) & Chr(34)
+                DeutschlandString = DeutschlandString & Chr(34) & StringNOTDBNull(DeutschlandRow("USTDIDNR"), "") & Chr(34)
             End If
             DeutschlandString = DeutschlandString & ";"
 
@@ -344,6 +344,7 @@ Partial Public Class FrmAuswertung
 
                     ' The XML file uses ISO-8859-1, while the CSV file uses code page 1252.
                     Dim xmltx As XmlTextWriter = New XmlTextWriter(XMLExportdateiname, Encoding.GetEncoding("ISO-8859-1"))
+                    Try
                     ' True writes standalone="yes" into the XML declaration.
                     xmltx.WriteStartDocument(True)
                     xmltx.Formatting = Formatting.Indented
@@ -464,13 +465,13 @@ Partial Public Class FrmAuswertung
                         xmltx.WriteEndElement()
 
                         'Warenbezeichnung aus der Datenbank holen. Ist der Fals, dass hier die nummer NULL ist, Kein Fehler sondern protokollieren
-                        selstring = "Select Text1 from Stammdaten where Stammdaten.Warennr='" & CStr(Xmlrec("Warennummer")).Trim.Replace("'", "''") & "';"
+                        selstring = "Select Text1 from Stammdaten where Stammdaten.Warennr='" & StringNOTDBNull(Xmlrec("Warennummer"), "").Trim.Replace("'", "''") & "';"
                         Formatstring = FBGetOneStringValue(selstring, "FEHLERFEHLERFEHLER", Nothing).Trim
                         ' A result equal to the "FEHLERFEHLERFEHLER" text passed to the lookup is
                         ' logged and written as "???". No semicolon replacement is needed here
                         ' because XmlTextWriter escapes the text.
                         If Formatstring = "FEHLERFEHLERFEHLER" Then
-                            Protokoll.WriteEntry("Zur Warennummer: " & CStr(Xmlrec("Warennummer")) & " kann keine Bezeichnung aus den Stammdaten geholt werden.", 999)
+                            Protokoll.WriteEntry("Zur Warennummer: " & StringNOTDBNull(Xmlrec("Warennummer"), "") & " kann keine Bezeichnung aus den Stammdaten geholt werden.", 999)
                             Formatstring = "???"
                         End If
                         ' Max 80
@@ -580,7 +581,9 @@ Partial Public Class FrmAuswertung
                     'Kopfteil
                     xmltx.WriteEndDocument()
 
+                    Finally
                     xmltx.Close()
+                    End Try
                     ' After a full pass i is one past the last item number, so i - 1 is the number
                     ' of Declarations written.
                     Return i - 1
