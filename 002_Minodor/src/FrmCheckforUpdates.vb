@@ -170,7 +170,7 @@ Ende:
             Textände = Textände.Replace(vbLf, vbCrLf)
         End If
 
-        txtChange.Text = Textände
+        If txtChange.Text.Length = 0 Then txtChange.Text = Textände
 
         ShowInTaskbar = True
         WindowState = FormWindowState.Normal
