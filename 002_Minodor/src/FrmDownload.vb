@@ -83,6 +83,7 @@ Public Class FrmDownload
 
                 Case "FTP"
                     Dim myFtpReq As FtpWebRequest = CType(FtpWebRequest.Create(Downloadlink), FtpWebRequest)
+                    If Len(lblBenutzername.Text.Trim) > 0 Then myFtpReq.Credentials = New NetworkCredential(lblBenutzername.Text, lblKennwort.Text)
                     myFtpReq.Timeout = 30000
                     myFtpResp = CType(myFtpReq.GetResponse(), FtpWebResponse)
 
@@ -109,6 +110,7 @@ Public Class FrmDownload
                     Try
 
                         Dim myFtpReq As FtpWebRequest = CType(FtpWebRequest.Create(Downloadlink), FtpWebRequest)
+                        If Len(lblBenutzername.Text.Trim) > 0 Then myFtpReq.Credentials = New NetworkCredential(lblBenutzername.Text, lblKennwort.Text)
                         myFtpReq.UsePassive = True
                         myFtpReq.Timeout = 30000
                         myFtpResp = CType(myFtpReq.GetResponse(), FtpWebResponse)
@@ -215,6 +217,7 @@ Public Class FrmDownload
         Dim overallCounter As Integer = 0
 
         Dim zaehler As Integer = 0
+        Try
         Do
             If (bgWorker.CancellationPending) Then
                 e.Cancel = True
@@ -229,6 +232,7 @@ Public Class FrmDownload
             zaehler += 1
 
             If zaehler Mod 50 = 0 Or zaehler = 1 Then
+                myProgress = New BGWProgress
                 myProgress.Art = BGWProgressArt.FORTSCHRITTSANZEIGE
                 myProgress.Counter = bytes_geladen
                 myProgress.Rekordanzahl = gesamtdateigroesse
@@ -238,6 +242,7 @@ Public Class FrmDownload
             End If
 
             If read = 0 And bytes_geladen = 0 Then
+                myProgress = New BGWProgress
                 myProgress.Art = BGWProgressArt.FEHLER
                 myProgress.Meldung = "Es konnten keine Daten empfangen werden."
                 bgWorker.ReportProgress(0, myProgress)
@@ -252,7 +257,7 @@ Public Class FrmDownload
             overallTimer.Stop()
             overallCounter += 1
             If overallCounter >= 10 Then
-                receiveTime = 4 * 1024 * 5 / (overallTimer.ElapsedMilliseconds / 1000)
+                receiveTime = 4 * 1024 * 10 / (overallTimer.ElapsedMilliseconds / 1000)
                 overallTimer.Reset()
                 overallCounter = 0
 
@@ -266,6 +271,15 @@ Public Class FrmDownload
 
 
         Loop While Not read = 0
+        Catch
+            Try
+                myFtpResp.Close()
+            Catch exx As Exception
+
+            End Try
+            If Not StreamZieldatei Is Nothing Then StreamZieldatei.Dispose()
+            Throw
+        End Try
 
         Try
             If StreamZieldatei Is Nothing Then StreamZieldatei.Dispose()
@@ -467,6 +481,7 @@ HATTEN_FEHLER_2:
                     Try
                         stream = New IO.FileStream(lblZieldatei.Text.Trim, IO.FileMode.Open, IO.FileAccess.Read)
                         PBIstBilddatei.Image = System.Drawing.Image.FromStream(stream)
+                        PBIstBilddatei.Image.Dispose()
                         PBIstBilddatei.Image = Nothing
                         Rueckgabewert_im_Klartext = "OK"
                         Me.DialogResult = Windows.Forms.DialogResult.OK
