@@ -6,13 +6,14 @@ Public Class FrmEinstAllgBPFelder
     Private ReadOnly BPTabelle_Bereits_Eingelesen As New HashSet(Of String)
 
     Private Sub FrmEinstAllgBp_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Cancellation is only requested here. Form settings are written below in either case.
+        ' While the worker runs, cancellation is requested and the close is held back. Form settings are written below in either case.
         If BGWBPFelderEinlesen.IsBusy Then
             'Initiiert das Abbruchereignis im Event: BGWBPFelderEinlesen_DoWork()
             BGWBPFelderEinlesen.CancelAsync()
             LblBPFelderInfo.Text = "Abbruch - einen Moment bitte - ich stoppe die Routinen."
             LblBPFelderInfo.BackColor = Color.LightPink
             Abbruch_Geklickt = True
+            e.Cancel = True
         End If
 
         Call Pure_Formularfelder_Schreiben(Me, "APPPARAMETER", Nothing, Nothing)
@@ -118,7 +119,6 @@ Public Class FrmEinstAllgBPFelder
                 Feldname = mybpFeld.Name
                 ' Doubling single quotes keeps the name inside its SQL string literal.
                 Feldname = Replace(Feldname, "'", "''")
-                Feldname = Replace(Feldname, Chr(34), Chr(34) & Chr(34))
                 Insert = Insert & "'" & Feldname.Trim & "',"
                 If mybpFeld.FieldInfo.FieldType = "Info" And mybpFeld.FieldInfo.Size = 0 Then
                     Insert = Insert & "'Text',"
@@ -129,7 +129,6 @@ Public Class FrmEinstAllgBPFelder
                 Beschreibung = mybpFeld.Info
 
                 Beschreibung = Replace(Beschreibung, "'", "''")
-                Beschreibung = Replace(Beschreibung, Chr(34), Chr(34) & Chr(34))
                 Insert = Insert & "'" & Beschreibung.Trim & "',"
                 If mybpFeld.FieldInfo.CanAccess = True Then
                     Insert = Insert & "1"
@@ -148,7 +147,6 @@ Public Class FrmEinstAllgBPFelder
                     Insert = Insert & "'" & Anzeigename & "',"
                     Feldname = mybpFeld.Name
                     Feldname = Replace(Feldname, "'", "''")
-                    Feldname = Replace(Feldname, Chr(34), Chr(34) & Chr(34))
                     Insert = Insert & "'" & Feldname.Trim & "_RTF',"
 
                     Insert = Insert & "'DataString',"
@@ -156,7 +154,6 @@ Public Class FrmEinstAllgBPFelder
 
                     Beschreibung = mybpFeld.Info
                     Beschreibung = Replace(Beschreibung, "'", "''")
-                    Beschreibung = Replace(Beschreibung, Chr(34), Chr(34) & Chr(34))
                     Insert = Insert & "'" & Beschreibung.Trim & "',"
                     If mybpFeld.FieldInfo.CanAccess = True Then
                         Insert = Insert & "1"
@@ -342,6 +339,10 @@ Public Class FrmEinstAllgBPFelder
     Private Sub BGWBPFelderEinlesen_RunWorkerCompleted(sender As Object, _
     e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BGWBPFelderEinlesen.RunWorkerCompleted
         cmdBPFelderNeuEinlesen.Enabled = True
+        If e.Error IsNot Nothing Then
+            Protokoll.WriteErrorEntry("Fehler beim Einlesen der büro+ Felder: " & e.Error.Message)
+            MsgBox("Beim Einlesen der büro+ Felder ist ein Fehler aufgetreten: " & e.Error.Message, MsgBoxStyle.Critical)
+        End If
     End Sub
 
 End Class
