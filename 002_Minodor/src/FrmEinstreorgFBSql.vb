@@ -114,6 +114,10 @@ Public Class FrmEinstReorgFBSql
             MessageBox.Show("Den Zielordner: " & Me.txtSQL_FBCSVExportOrdner.Text & " gibt es nicht.")
             Exit Sub
         End If
+        If IsNothing(Me.LBox_FBsqltabellen.SelectedItem) = True Then
+            MessageBox.Show("Bitte erst eine Tabelle aus der Liste auswählen!")
+            Exit Sub
+        End If
         Tabname = Me.LBox_FBsqltabellen.SelectedItem.ToString.Trim
         Dateiname = Me.txtSQL_FBCSVExportOrdner.Text.Trim
 
@@ -312,7 +316,7 @@ Public Class FrmEinstReorgFBSql
             MyGrundlagen(X) = Replace(MyGrundlagen(X), "@@@@@", Chr(39) & "|| ASCII_CHAR(13) || ASCII_CHAR(10) ||" & Chr(39))
         Next
 
-        Meldung = "Es wurden insgesamt: " & MyGrundlagen.Length & " SQL Abfragen gefunden." & vbCrLf
+        Meldung = "Es wurden insgesamt: " & Array.FindAll(MyGrundlagen, Function(s) Not IsNothing(s) AndAlso s.Trim.Length <> 0).Length & " SQL Abfragen gefunden." & vbCrLf
         Meldung = Meldung & "Sollen diese wirklich ausgeführt werden?"
 
         If IsNothing(Protokoll) = False Then
@@ -390,10 +394,10 @@ Public Class FrmEinstReorgFBSql
 
         If (Val(TxtSQL_FBExportLimiter.Text) = 0) And (Val(txtSQL_FBSkipLimiter.Text) = 0) Then
             txtSQLQuery.Text = "Select * from " & Chr(34) & Me.LBox_FBsqltabellen.SelectedItem.ToString.Trim & Chr(34) & ";"
-        End If
-
-        If Val(txtSQL_FBSkipLimiter.Text) = 0 Then
+        ElseIf Val(txtSQL_FBSkipLimiter.Text) = 0 Then
             txtSQLQuery.Text = "Select first " & TxtSQL_FBExportLimiter.Text & " * from " & Chr(34) & Me.LBox_FBsqltabellen.SelectedItem.ToString.Trim & Chr(34) & ";"
+        ElseIf Val(TxtSQL_FBExportLimiter.Text) = 0 Then
+            txtSQLQuery.Text = "Select SKIP " & txtSQL_FBSkipLimiter.Text & " * from " & Chr(34) & Me.LBox_FBsqltabellen.SelectedItem.ToString.Trim & Chr(34) & ";"
         Else
             ' Firebird FIRST n SKIP m. Example: limit 100 and skip 200 return rows 201 to 300 of
             ' the unordered result.
