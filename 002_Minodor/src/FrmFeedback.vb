@@ -236,8 +236,12 @@ Public Class FrmFeedback
             ' label visible during sending.
             Me.Refresh()
             Dim tmpResult As String
-            tmpResult = SendSMTPeMail(txtSmtpEmpfaenger.Text, txtsmtpAbsender.Text, tmpBetreff, txtFehlerbeschreibung.Text, txtsmtpserver.Text, 1, Nothing,
-                                    txtsmtpauthuser.Text, txtsmtpauthpassword.Text, CInt(txtsmtpport.Text), tmpDateinamenAlle, chkSMTPEnableSSL.Checked)
+            Try
+                tmpResult = SendSMTPeMail(txtSmtpEmpfaenger.Text, txtsmtpAbsender.Text, tmpBetreff, txtFehlerbeschreibung.Text, txtsmtpserver.Text, 1, Nothing,
+                                        txtsmtpauthuser.Text, txtsmtpauthpassword.Text, CInt(txtsmtpport.Text), tmpDateinamenAlle, chkSMTPEnableSSL.Checked)
+            Catch ex As InvalidCastException
+                tmpResult = ex.Message
+            End Try
 
             Cursor.Current = Cursors.Default
             lblWirdGesendet.Visible = False
