@@ -122,13 +122,13 @@ Public Class FrmFormelAssistent
             If Eintrag.CheckState = CheckState.Checked Then
                 Länder = Eintrag.Text
                 Länder = Microsoft.VisualBasic.Left(Länder, InStr(Länder, "-") - 1).Trim
-                LänderAngehakt = True
                 ' 276 is never written into the formula even when checked; it has to be added by
                 ' hand.
                 If Länder = "276" Then
                     MessageBox.Show("Deutschland als Land wurde ausgeklammert - wenn Sie es brauchen, " &
                                     "dann manuell in der Formel hinzufügen")
                 Else
+                    LänderAngehakt = True
                     LänderVorgangarten = LänderVorgangarten & "Vorgangarchiv.LiLand<>" & Länder & " AND "
                 End If
             End If
@@ -136,8 +136,11 @@ Public Class FrmFormelAssistent
         If LänderAngehakt = True Then
             LänderVorgangarten = Microsoft.VisualBasic.Left(LänderVorgangarten, LänderVorgangarten.Length - 5)
             LänderVorgangarten = LänderVorgangarten & ",false,"
+        Else
+            ' No country test was written: drop the "if(" opened for it.
+            LänderVorgangarten = Microsoft.VisualBasic.Left(LänderVorgangarten, LänderVorgangarten.Length - 3)
         End If
-        LänderVorgangarten = LänderVorgangarten & "true)"
+        LänderVorgangarten = LänderVorgangarten & If(LänderAngehakt, "true)", "true")
         If VorgangartenAngehakt = True Then LänderVorgangarten = LänderVorgangarten & ")"
         TxtFXFormel.Text = LänderVorgangarten
     End Sub
