@@ -50,7 +50,10 @@ Public Class FrmHauptform
         Try
             System.Diagnostics.Process.Start(Ziel)
         Catch ex As Exception
-            ' If the PDF cannot be opened, nothing is shown or logged.
+            ' If the PDF cannot be opened, the error is shown and logged.
+            Meldung = "Kann Hilfedatei: " & Ziel & " nicht öffnen. " & ex.Message
+            Protokoll.WriteEntry("ToolStripMenuItemHilfedateiAufrufen: " & Meldung, 999)
+            MsgBox(Meldung)
             Exit Sub
         End Try
     End Sub
@@ -86,7 +89,7 @@ Public Class FrmHauptform
             If (Not IsNothing(Anzeigeformular)) Then
                 Anzeigeformular.Left = 0
                 Anzeigeformular.Top = MenuLeiste.Height
-                Anzeigeformular.Height = Height + MenuLeiste.Height
+                Anzeigeformular.Height = ClientSize.Height - MenuLeiste.Height
                 Anzeigeformular.Width = Width
                 Anzeigeformular.Refresh()
             End If
