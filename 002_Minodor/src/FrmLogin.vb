@@ -433,10 +433,14 @@ Public Class FrmLogin
             ' The company name can only be filled through the "..." button, because the text box
             ' is disabled. The placeholder is compared case-insensitively.
             MessageBox.Show("Der Firmenname darf nicht leer sein. Klicken Sie auf den Button mit den 3 Punkten.")
+            CmdOK.Enabled = True
+            CmdAbbruch.Enabled = True
             Exit Sub
 
         ElseIf TxtBPFirmenname.Text.ToLower = "<firmenname>" Then
             MessageBox.Show("Der Firmenname ist noch nicht korrekt. Klicken Sie auf den Button mit den 3 Punkten.")
+            CmdOK.Enabled = True
+            CmdAbbruch.Enabled = True
             Exit Sub
 
         End If
@@ -788,7 +792,7 @@ Public Class FrmLogin
             Try
                 Dim proc As Process = Process.Start(start)
             Catch ex2 As Exception
-                Meldung = "Der Ordner " & CommonAppDataFolder & " kann nicht geöffnet werden: " & ex.Message
+                Meldung = "Der Ordner " & CommonAppDataFolder & " kann nicht geöffnet werden: " & ex2.Message
                 MessageBox.Show(Meldung)
             End Try
 
