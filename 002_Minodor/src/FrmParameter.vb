@@ -41,6 +41,7 @@ Public Class FrmParameter
         End If
 
         If ComboBundesland.Text = "" Then
+            BPMandant.First()
             Dim bundesland As String = StringNOTDBNull(BPMandant.Fields("BuLand").Text, "")
             If bundesland <> "" Then
                 ' Only the first two characters are compared with the two-digit prefix of each
