@@ -16,6 +16,7 @@ Public Class FrmStammdaten
     Private Sub CmdPruefen_Click(sender As Object, e As EventArgs) Handles cmdPruefen.Click
         Meldung = "Es werden alle Artikel im büro+ überprüft, ob deren Intrastatnummer korrekt ist." & vbCrLf
         Meldung += "Vorgang starten ?"
+        If BGWPruefen.IsBusy Then Exit Sub
         If MessageBox.Show(Meldung, "Prüfen?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then Exit Sub
         CmdAbbruch.Enabled = True
         Me.Refresh()
@@ -105,11 +106,10 @@ Public Class FrmStammdaten
             FBExecuteSQLNonQuery(SQLString, Nothing, fehlermeldung)
 
             DGVStammdaten.DataSource = Nothing
-            ' Progress is sized from a CRLF split of the whole file. A trailing CRLF gives one
-            ' extra empty element. zaehler ends at line count + 1, so Maximum = maxlines + 1 keeps
-            ' Value within range. For 3 lines ending in CRLF, the split gives 4, Maximum is 5 and
-            ' zaehler ends at 4.
-            maxlines = Split(New StreamReader(dateiname).ReadToEnd(), vbCrLf).Length
+            ' Progress is sized from the same line read that the import loop uses. zaehler ends
+            ' at line count + 1, so Maximum = maxlines + 1 keeps Value within range. For 3 lines,
+            ' maxlines is 3, Maximum is 4 and zaehler ends at 4.
+            maxlines = System.IO.File.ReadAllLines(dateiname, System.Text.Encoding.Default).Length
             pBarFortschritt.Minimum = 0
             pBarFortschritt.Maximum = maxlines + 1
             pBarFortschritt.Value = 0
@@ -347,13 +347,15 @@ Public Class FrmStammdaten
         Do
             Try
                 ' Articles are read in chunks of maxfieldlines records. NumberOfRecordsRead
-                ' returns the chunk size, and 0 ends the loop. A read error is also turned into 0,
-                ' which ends the check as well.
+                ' returns the chunk size, and 0 ends the loop. A read error ends the check with an
+                ' error message.
                 Listfeld = BPArtikel.ReadFieldListValuesChunk(hashedIndex, maxfieldlines, NumberOfRecordsRead)
             Catch ex As System.Exception
                 Protokoll.WriteErrorEntry("Fehler bei BPListfeld: " & ex.Message & " - " & AcquireString)
                 Listfeld = -1
                 NumberOfRecordsRead = 0
+                e.Result = "Fehler bei BPListfeld: " & ex.Message & " - " & AcquireString
+                Exit Sub
             End Try
 
             If NumberOfRecordsRead = 0 Then
@@ -369,6 +371,7 @@ Public Class FrmStammdaten
                 Meldung &= "Fehlermeldung:" & vbNewLine
                 Meldung &= ex.Message
                 Protokoll.WriteErrorEntry(Meldung)
+                e.Result = Meldung
                 Exit Sub
             End Try
             For indexd = 0 To NumberOfRecordsRead - 1
@@ -613,6 +616,8 @@ NaechsterDatensatz:
         If MessageBox.Show(Meldung, "Ersetzen?", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then Exit Sub
         CmdAbbruch.Enabled = True
         Me.Refresh()
+        pBarFortschritt.Value = 0
+        pBarFortschritt.Maximum = 100
         ' The handler waits here until the worker has ended, then disables the cancel button and
         ' hides the progress bar.
         BGWErsetzen.RunWorkerAsync(txtIntrastatAlt.Text & "|" & txtIntrastatNeu.Text)
@@ -754,7 +759,7 @@ NaechsterDatensatz:
             Catch ex As Exception
                 Meldung = "Die Zieldatei: " & filepath & " ist bereits vorhanden und kann nicht gelöscht werden. Ist diese vielleicht noch geöffnet?"
                 MessageBox.Show(Meldung, "Fehler beim Löschen...", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
-
+                Exit Sub
             End Try
 
         End If
