@@ -503,7 +503,13 @@ Public Class FrmWarenexport
                 BPVorgangpositionArchiv.Fields("BelegNr").AsString = DemoBelegNr
                 ' DemoPosNr must be numeric at this point. Position entries start with the
                 ' Zeilennr before " - ", e.g. "3 - A-17 - Schraube" gives 3.
-                BPVorgangpositionArchiv.Fields("ZeilenNr").AsInteger = CInt(DemoPosNr)
+                Try
+                    BPVorgangpositionArchiv.Fields("ZeilenNr").AsInteger = CInt(DemoPosNr)
+                Catch ex As Exception
+                    LblMeldung.Text = "<DIE DEMO ZEILENPOSITION KANN NICHT GEFUNDEN WERDEN - BITTE GÜLTIGE ZEILENNR EINTRAGEN>"
+                    LblMeldung.Visible = True
+                    GoTo NachNichtGefunden
+                End Try
                 If (Not BPVorgangpositionArchiv.GotoKey()) Then
                     LblMeldung.Text = "<DIE DEMO ZEILENPOSITION KANN NICHT GEFUNDEN WERDEN - BITTE GÜLTIGE ZEILENNR EINTRAGEN>"
                     ' Jumps to the failure block. The success path leaves at the Exit Sub before
@@ -766,7 +772,8 @@ NachNichtGefunden:
             Call SetVorschau()
 
         Catch ex As Exception
-
+            Protokoll.WriteErrorEntry("Warenexport FXButtonClick " & ex.Message)
+            MessageBox.Show("Die Formel konnte nicht übernommen werden: " & ex.Message)
         End Try
 
     End Sub
