@@ -178,7 +178,7 @@ Module LL19
 
                 Ergstring = ""
 
-                If (StartPD + Len(Tabelle & ".")) < RestString.Length Then
+                If (StartPD + Len(Tabelle & ".")) <= RestString.Length AndAlso (StartPD = 1 OrElse Not LL_IstNamenszeichen(Mid(RestString, StartPD - 1, 1))) Then
                     ' The positions are 1-based, as used by InStr and Mid. The first character
                     ' after the prefix sits at StartPD + Len(prefix).
                     For i As Integer = StartPD + Len(Tabelle & ".") To RestString.Length
@@ -216,6 +216,10 @@ Module LL19
 
         Next
         Return TabellenListe
+    End Function
+
+    Private Function LL_IstNamenszeichen(Zeichen As String) As Boolean
+        Return (Asc(Zeichen) > 47 And Asc(Zeichen) < 58 Or Asc(Zeichen) > 64 And Asc(Zeichen) < 91 Or Asc(Zeichen) = 95)
     End Function
 
     ''' <summary>
