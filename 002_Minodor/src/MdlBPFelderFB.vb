@@ -332,10 +332,6 @@ Module MdlBPFelderFB
                     If Not Feldliste.Contains(tmp) Then 'Preventions, falls das Feld nicht doppelt in der Liste enthalten ist.
                         Feldliste.Add(tmp)
 
-                        If tmp.ToLower.Contains("bild") Then
-                            BPFelderTypHash.Clear()
-                            Stop
-                        End If
                         'Ist nicht Tabelle.Feldname --> jetzt aber nur noch Feldtyp
                         FeldType = BPGetFieldType_from_BPFelder(BPTabellenname, Mid(tmp, InStr(tmp, ".") + 1))
                         ' The first unknown field aborts the loop. Both strings become FEHLER, and
