@@ -416,6 +416,7 @@ Module MdlLoginAllgemein
         ' the time part must not reach the file name, hence the replacement.
         Protokolldatei &= " " & Now.ToString & ".txt"
         Protokolldatei = Replacestr(Protokolldatei, ":", "-")
+        Protokolldatei = Replacestr(Protokolldatei, "/", "-")
 
         'Unterordner Protokoll anlegen
         If IO.Directory.Exists(CommonAppDataFolder & "\Protokoll") = False Then
