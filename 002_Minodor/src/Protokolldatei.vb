@@ -99,7 +99,7 @@ Public Class Protokolldatei
 	''' Protokollfunktion is off.
 	''' </summary>
 	Public Sub WriteErrorEntry(ByVal message As String)
-		If Not IsNothing(ProtokollStreamWriter.BaseStream) Then
+		If ProtokollStreamWriter IsNot Nothing AndAlso Not IsNothing(ProtokollStreamWriter.BaseStream) Then
 			message = message.Replace(vbNewLine, vbNewLine & Space(22))
 			message = Now.ToString & " - !!! AUSNAHMEFEHLER - " & GetCallingProcedure() & ":" & message
 
