@@ -368,7 +368,10 @@ Module mdlBPKonstAdressen
 
         ' The address is put in edit mode because its IBAN, BIC and BLZNR are written further down
         ' and posted at the end.
-        BPAdressen_Edit()
+        If BPAdressen_Edit() <> "" Then
+            Protokoll.WriteErrorEntry("Die Adresse: " + BPAdressen_BankDaten.Adrnr + " konnte nicht bearbeitet werden - Bank wird nicht angelegt.")
+            Exit Sub
+        End If
         BPAdressen_BnkVb.First()
         ' Every existing record is cleared as default first, so the new record ends up as the only
         ' one with StdKz set.
