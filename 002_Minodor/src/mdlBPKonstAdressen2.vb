@@ -76,8 +76,8 @@ Module mdlBPKonstAdressen2
         BPAdressen2_LtzAend = BPAdressen2.Fields("LtzAend")
         BPAdressen2_Rabkz = BPAdressen2.Fields("Rabkz")
         BPAdressen2_ErstDat = BPAdressen2.Fields("ErstDat")
-        ' This one field is read from BPAdressen, not from BPAdressen2.
-        BPAdressen2_KontDurch = BPAdressen.Fields("KontDurch") ' QUERY-Feldname ohne Wert löschen
+        ' This field is read from BPAdressen2, like all the others.
+        BPAdressen2_KontDurch = BPAdressen2.Fields("KontDurch") ' QUERY-Feldname ohne Wert löschen
         BPAdressen2_ValutaTg = BPAdressen2.Fields("ValutaTg")
         BPAdressen2_SktoTg1 = BPAdressen2.Fields("SktoTg1")
         BPAdressen2_SktoSz1 = BPAdressen2.Fields("SktoSz1")
@@ -176,7 +176,7 @@ Module mdlBPKonstAdressen2
                 BPAdressen2_AdrNr.value = CType(999999999999, Long)
                 BPAdressen2.ApplyRange()
                 BPAdressen2.Last()
-                nr = (BPAdressen2_AdrNr.value)
+                nr = If(IsNumeric(BPAdressen2_AdrNr.value), CType(BPAdressen2_AdrNr.value, Long), CType(von2, Long) - 1)
                 Meldung = "BPgetNewLastAdrNr: Letzte gefundene Nummer war = Nummer bis1... Neue gefundene Nummer: " & nr.ToString
                 Protokoll.WriteEntry("BPgetNewLastAdrNr: " & Meldung, 999)
             End If
