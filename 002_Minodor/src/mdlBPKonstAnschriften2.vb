@@ -200,7 +200,7 @@ Module mdlBPKonstAnschriften2
         BPAnschriften2.Last()
         ' Relies on the index AdrNrAnsNr ordering records by AnsNr within one AdrNr, so the last
         ' record in the range holds the highest number.
-        Return CLng(BPAnschriften2.Fields.Item("AnsNr").Value) + 1
+        Return CLng(IntegerNotDBNull(BPAnschriften2.Fields.Item("AnsNr").Value, -1)) + 1
         '--------------------------------------------------------------
 
     End Function
