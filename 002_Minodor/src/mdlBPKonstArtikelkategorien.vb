@@ -133,7 +133,7 @@ Module mdlBPKonstArtikelkategorien
         BPArtikelkategorien.Fields("ParentNr").AsInteger = 0
         BPArtikelkategorien.GotoKey()
 
-        Do Until IntegerNotDBNull(BPArtikelkategorien.Fields("ParentNr").Value, 0) <> 0
+        Do Until IntegerNotDBNull(BPArtikelkategorien.Fields("ParentNr").Value, 0) <> 0 OrElse Hash.Contains(BPArtikelkategorien.Fields("Nr").Value)
             Hash.Add(BPArtikelkategorien.Fields("Nr").Value)
             BPArtikelkategorien.Next()
         Loop
