@@ -93,6 +93,8 @@ Module mdlBPKonstKalender
           BPKalender.Cancel()
           Meldung = "Es gab auch beim zweiten Versuch einen Fehler beim Versuch einen Datensatz an die Tabelle Kalender zu hängen." & exp2.Message
           Protokoll.WriteErrorEntry("BPKalender_Eintrag: " & Meldung)
+          BPKalender_Eintrag = False
+          BPKalender.CancelRange()
           Exit Function
         End Try
       End Try
