@@ -107,8 +107,8 @@ Module mdlBPKonstMandant_BnkVb
     ' The BLZ and KNr values assigned after SetKey are search values for GotoKey, so the index
     ' must be selected and SetKey called first.
     BPAdressen_BnkVb.Indices("BlzKtoNr").Select()
-    BPAdressen_BnkVb.SetKey()
     BPAdressen_BnkVb.First()
+    BPAdressen_BnkVb.SetKey()
 
     BPAdressen_BnkVb.Fields("BLZ").AsString = BPBankdaten.BLZ
     BPAdressen_BnkVb.Fields("KNr").AsString = BPBankdaten.KNr
@@ -121,6 +121,24 @@ Module mdlBPKonstMandant_BnkVb
         ' BlzNr holen für Reimport
         BPBankdaten.BLZNR = IntegerNotDBNull(BPAdressen_BnkVb.Fields("Blznr").Value, 0)
         BPBankdaten.BkKuBez = BPAdressen_BnkVb.Fields("BkKuBez").Text
+
+        ' Standard bei allen vorhandenen Banken entfernen, danach den Eintrag wieder suchen
+        BPAdressen_BnkVb.First()
+        While BPAdressen_BnkVb.Eof = False
+          If BPAdressen_BnkVb.Fields("StdKz").Value = True Then
+            BPAdressen_BnkVb.Edit()
+            BPAdressen_BnkVb.AutoSetSatzDatum = True
+            BPAdressen_BnkVb.Fields("StdKz").Value = False
+            BPAdressen_BnkVb.Post()
+            BPAdressen_BnkVb.PostNestedDataSet()
+          End If
+          BPAdressen_BnkVb.Next()
+        End While
+        BPAdressen_BnkVb.First()
+        BPAdressen_BnkVb.SetKey()
+        BPAdressen_BnkVb.Fields("BLZ").AsString = BPBankdaten.BLZ
+        BPAdressen_BnkVb.Fields("KNr").AsString = BPBankdaten.KNr
+        BPAdressen_BnkVb.GotoKey()
 
         ' ab!
         BPAdressen_BnkVb.Edit()
