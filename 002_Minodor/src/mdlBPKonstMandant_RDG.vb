@@ -113,7 +113,7 @@ Module mdlBPKonstMandant_RDG
 				' Example with 8 and rounding up: 10 - 8 = 2 decimals, so 4.321 becomes 432.1,
 				' then 433, is digit-checked as a whole number and divided back to 4.33.
 				Ziffernstelle = 10 - Ziffernstelle
-				Preis *= 10 ^ Ziffernstelle
+				Preis = CDbl(CDec(Preis) * CDec(10 ^ Ziffernstelle))
 				Ergebnis = Math.Ceiling(Preis)
 				Ergebnis = BPRunden_Ziffernprüfen(Ergebnis, RdgNr)
 				Ergebnis /= 10 ^ Ziffernstelle
@@ -126,7 +126,7 @@ Module mdlBPKonstMandant_RDG
 				Ergebnis = BPRunden_Ziffernprüfen(Ergebnis, RdgNr)
 			ElseIf RundeNach = 0 And Ziffernstelle > 5 Then
 				Ziffernstelle = 10 - Ziffernstelle
-				Preis *= 10 ^ Ziffernstelle
+				Preis = CDbl(CDec(Preis) * CDec(10 ^ Ziffernstelle))
 				Ergebnis = Math.Floor(Preis)
 				Ergebnis = BPRunden_Ziffernprüfen(Ergebnis, RdgNr)
 				Ergebnis /= 10 ^ Ziffernstelle
