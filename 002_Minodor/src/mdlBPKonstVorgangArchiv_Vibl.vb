@@ -38,7 +38,7 @@ Module mdlBPKonstVorgangArchiv_Vibl
         End If
         If MitInit And Not BPTabelleInitialisiert.Contains("VORGANGARCHIV_VIBLS_INIT") Then
             BPKonstVorgangArchiv_VIBL_init()
-            BPTabelleInitialisiert.Contains("VORGANGARCHIV_VIBLS_INIT")
+            BPTabelleInitialisiert.Add("VORGANGARCHIV_VIBLS_INIT")
         End If
         BPVorgangArchiv_VIBL_Initialisieren = True
     End Function
