@@ -37,6 +37,7 @@ Module mdlBPKonstVorgangarten
         ' Rebuilt on every call, even when the dataset already exists. A duplicate Nr makes Add
         ' throw out of this function.
         BPVorgangarten_Hash.Clear()
+        BPVorgangarten.First()
         Do Until BPVorgangarten.eof
             ' Reads the fields by name rather than through the cached handles, so this works when
             ' MitInit is False.
