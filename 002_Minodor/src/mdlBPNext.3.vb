@@ -127,7 +127,7 @@ Partial Module mdlBPNext
         Memo = UCase(Memo)
         Key = UCase(Key)
 
-        Dim Pos As Integer = InStr(Memo, Key & ":")
+        Dim Pos As Integer = InStr(Chr(13) & Chr(10) & Memo, Chr(13) & Chr(10) & Key & ":")
 
         If Pos = 0 Then
             Return ""
@@ -166,7 +166,7 @@ Partial Module mdlBPNext
         memo = UCase(memo)
         key = UCase(key)
 
-        pos = InStr(memo, key & ":")
+        pos = InStr(Chr(13) & Chr(10) & memo, Chr(13) & Chr(10) & key & ":")
 
         If pos = 0 Then
             ' A missing key is appended as a new line at the end of the memo.
