@@ -374,12 +374,14 @@ Partial Module mdlBPNext
             End If
 
             ' The rollback runs whatever the user answered, and the answer only decides the return
-            ' value. Only Artikel is rolled back here; for any other table nothing is undone in
-            ' this branch.
+            ' value. Only Artikel and Artikellieferanten are rolled back here; for any other table
+            ' nothing is undone in this branch.
             Try
                 Select Case Tabname
                     Case BPTabellenname_Auswahl.ARTIKEL
                         BPArtikel.Rollback()
+                    Case BPTabellenname_Auswahl.ARTIKELLIEFERANTEN
+                        BPArtikelLieferanten.Rollback()
                 End Select
             Catch ex As Exception
                 Meldung = "Beim Versuch die Transaktion rückgängig zu machen ist ein Fehler aufgetreten, der es nicht möglich macht, das Programm weiterlaufen zu lassen. " & vbNewLine & ex.Message
@@ -388,12 +390,14 @@ Partial Module mdlBPNext
                 Ergebnis = False
             End Try
         Else
-            ' With no open transaction there is nothing to roll back, so the pending Artikel edit
-            ' is cancelled instead. The result stays True and the caller goes on. Other tables are
-            ' left untouched.
+            ' With no open transaction there is nothing to roll back, so the pending Artikel or
+            ' Artikellieferanten edit is cancelled instead. The result stays True and the caller
+            ' goes on. Other tables are left untouched.
             Select Case Tabname
                 Case BPTabellenname_Auswahl.ARTIKEL
                     BPArtikel.Cancel()
+                Case BPTabellenname_Auswahl.ARTIKELLIEFERANTEN
+                    BPArtikelLieferanten.Cancel()
             End Select
         End If
         Return Ergebnis
