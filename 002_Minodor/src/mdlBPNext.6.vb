@@ -206,6 +206,7 @@ Partial Module mdlBPNext
     Public Sub BPSortVorgangPositionen(ByVal Belegnr As String, ByVal Sortfeld As String)
         'Positionen sortieren
         Dim SortArray As New SortedDictionary(Of String, String)
+        Dim MaxAlteZeile As Integer = 0
 
         'XX. zu Sortierenden Vorgang ermitteln
         BPVorgangPosition.Indices("Nr").Select
@@ -229,18 +230,20 @@ Partial Module mdlBPNext
                             ' The line number is part of the key, so lines with equal sort values
                             ' do not collide. A repeated line number within the document would
                             ' make Add throw.
-                            SortArray.Add("00" & CInt(Val(BPArtikel.Fields(Sortfeld).Text)) & "-" & BPVorgangPosition.Fields("Zeilennr").Text, BPVorgangPosition.Fields("Zeilennr").Text & "|" & BPVorgangposition_ArtNr.Text)
+                            SortArray.Add("00" & CInt(Val(BPArtikel.Fields(Sortfeld).Text)) & "-" & CInt(Val(BPVorgangPosition.Fields("Zeilennr").Text)).ToString("000"), BPVorgangPosition.Fields("Zeilennr").Text & "|" & BPVorgangposition_ArtNr.Text)
                         Case 2
-                            SortArray.Add("0" & CInt(Val(BPArtikel.Fields(Sortfeld).Text)) & "-" & BPVorgangPosition.Fields("Zeilennr").Text, BPVorgangPosition.Fields("Zeilennr").Text & "|" & BPVorgangposition_ArtNr.Text)
+                            SortArray.Add("0" & CInt(Val(BPArtikel.Fields(Sortfeld).Text)) & "-" & CInt(Val(BPVorgangPosition.Fields("Zeilennr").Text)).ToString("000"), BPVorgangPosition.Fields("Zeilennr").Text & "|" & BPVorgangposition_ArtNr.Text)
                         Case Else
-                            SortArray.Add(CInt(Val(BPArtikel.Fields(Sortfeld).Text)) & "-" & BPVorgangPosition.Fields("Zeilennr").Text, BPVorgangPosition.Fields("Zeilennr").Text & "|" & BPVorgangposition_ArtNr.Text)
+                            SortArray.Add(CInt(Val(BPArtikel.Fields(Sortfeld).Text)) & "-" & CInt(Val(BPVorgangPosition.Fields("Zeilennr").Text)).ToString("000"), BPVorgangPosition.Fields("Zeilennr").Text & "|" & BPVorgangposition_ArtNr.Text)
                     End Select
+                Else
+                    MaxAlteZeile = Math.Max(MaxAlteZeile, CInt(Val(BPVorgangPosition.Fields("Zeilennr").Text)))
                 End If
                 BPVorgangPosition.Next
             Loop
         End If
         'XX. Vorgangpositionen ändern
-        Dim Lfd As Integer = 1
+        Dim Lfd As Integer = MaxAlteZeile + 1
         For Each op As KeyValuePair(Of String, String) In SortArray
             BPVorgangPosition.Indices("ArtNr").Select
             BPVorgangPosition.SetKey
