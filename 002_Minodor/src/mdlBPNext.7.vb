@@ -222,11 +222,7 @@ Partial Module mdlBPNext
                 If StringNOTDBNull(BPSuchbegriffVorgabe.Company, "") <> "" Then
                     Temp = BPSuchbegriffVorgabe.Company
                     Temp = UCase(StripHTML(Temp))
-                    Temp = Temp.Replace("WO", "") '"WO", "DER", "DIE", "DAS" und "UND"
-                    Temp = Temp.Replace("DER", "")
-                    Temp = Temp.Replace("DIE", "")
-                    Temp = Temp.Replace("DAS", "")
-                    Temp = Temp.Replace("UND", "")
+                    Temp = String.Join(" ", Temp.Split(" "c).Where(Function(w) Array.IndexOf({"WO", "DER", "DIE", "DAS", "UND"}, w) < 0)) '"WO", "DER", "DIE", "DAS" und "UND"
                 Else
                     Temp = BPSuchbegriffVorgabe.Lastname & BPSuchbegriffVorgabe.Firstname
 
@@ -321,6 +317,7 @@ Partial Module mdlBPNext
                 End If
             Catch ex As Exception
                 Protokoll.WriteErrorEntry("BPKontenplan Suchbeg editieren: " & ex.Message)
+                BPKontenplan.Cancel()
             End Try
             'Falls ein Konto-Datensatz gefunden wurde, Bezeichnung aktualisieren
             Try
