@@ -301,7 +301,7 @@ Module mdlBPXMLEinlesen
 
 
                     Select Case BPXMLDataset.Tables(Tabellenname).Columns(i - 1).DataType.FullName
-                        Case "System.String"
+                        Case "System.String", "System.Object"
                             ' Only ARTNR is HTML-decoded, so "A&amp;B" becomes "A&B" there, while
                             ' other text columns keep the encoded form.
                             If BPXMLDataset.Tables(Tabellenname).Columns(i - 1).ColumnName.ToUpper = "ARTNR" Then
@@ -364,6 +364,12 @@ Module mdlBPXMLEinlesen
             Catch ex As Exception
                 Protokoll.WriteErrorEntry("XMLReader Fehler: " & ex.Message)
             End Try
+            If Not ResultDataset.Tables.Contains(Tabellenname) Then
+                TextNachricht = "XMLReader: Tabelle nicht gefunden: " & Tabellenname
+                Protokoll.WriteErrorEntry(TextNachricht)
+                ResultDataset.Dispose()
+                Return TextNachricht
+            End If
             ersterWert = 0
             ' ResultDataset erstellt, Spaltennamen umbenennen
             For Each sFeldnamen As String In ArrayXMLReihenfolgeFeldnamen
