@@ -47,7 +47,7 @@ Partial Module mdlBP_LL_Felder
 				End Try
 			Case "INTEGER", "DOUBLE"
 				Try
-					Dim iZahlwert As Integer = ll_fxwert.FXWert
+					Dim iZahlwert As Double = ll_fxwert.FXWert
 					If iZahlwert = -12345 Then
 						Protokoll.WriteEntryProcedure(ll_fxwert.Zieltabelle & ": " & ll_fxwert.FeldTyp.ToUpper & " Feld wird nicht angepasst - der Wert ist -12345 und triggert damit den INAKTIV Haken", 10)
 						Return True
@@ -104,6 +104,7 @@ Partial Module mdlBP_LL_Felder
 				End If
 			End If
 		Catch ex As Exception
+			Protokoll.WriteErrorEntry("Fehler beim Ein-/Aufrollen der Stückliste: " & ex.Message)
 		End Try
 
 		Return True
