@@ -28,9 +28,9 @@ Partial Module mdlBP_LL_Felder
         Dim BooleanFeld As Boolean = False
         Dim wert As Double = 0.0
         Dim BPStrArtiK As String
-        ' The progress form is created on every call but shown only when a whole table with more
-        ' than 30 fields is read field by field.
-        Dim Fortschritt As New FrmFortschrittsanzeige
+        ' The progress form is created only when a whole table is read field by field, and shown
+        ' only when that table has more than 30 fields.
+        Dim Fortschritt As FrmFortschrittsanzeige = Nothing
         Dim AcquireString As String = ""
         Dim FeldID As Integer = 0
         Dim Felder As System.Array
@@ -638,6 +638,7 @@ NextFieldname:
                             Diagnostics.Debugger.Break()
                             Exit Sub
                         End If
+                        Continue For
                     End If
 
                     ' Felder returns one value per field in the acquire string, in the same order
@@ -863,6 +864,7 @@ NextSpeedField:
                     Exit Sub
                 End If
                 Felderzahl = BParrArtiK.Fields.Count
+                Fortschritt = New FrmFortschrittsanzeige
                 Fortschritt.Visible = False
                 ' Small tables finish quickly enough that the window stays hidden.
                 If Felderzahl > 30 Then
@@ -1060,6 +1062,7 @@ NextField:
                 ' The form is hidden whether or not it was shown. It is not reused after this
                 ' call.
                 Fortschritt.Visible = False
+                Fortschritt.Dispose()
             Else
                 'Speedlizenz
                 Dim Felderzahlname As String = ""
@@ -1267,6 +1270,12 @@ NextField:
                 ' dataset. This allows all values to be read in one ReadFieldListValues call.
                 Meldung = BPGetAcquireString_from_BPFelder_Table(FBDataset.Tables("BPFelder"), AcquireString)
                 FeldID = BParrArtiK.AcquireFieldList(AcquireString)
+                If FeldID = -1 Then
+                    Meldung = "Gravierendes Problem beim Zugriff auf büro+ Daten. AcquireString: " & AcquireString & " - das ergibt so aber keine gültigen Daten aus vorhandenen Tabellen!" & vbCrLf
+                    Meldung = Meldung & "Dataset Name: " & BParrArtiK.Name
+                    Protokoll.WriteErrorEntry(Meldung)
+                    Exit Sub
+                End If
                 Felder = BParrArtiK.ReadFieldListValues(FeldID)
 
                 ItemNr = 0
@@ -1342,7 +1351,7 @@ NextField:
                         Case "DATE", "DATETIME"
                             Try
                                 If DummyWerte = False Then
-                                    DatumFeld = DateNOTDBNull(CDate(Felder.GetValue(ItemNr)), New Date(year:=1900, month:=1, day:=1))
+                                    DatumFeld = DateNOTDBNull(Felder.GetValue(ItemNr), New Date(year:=1900, month:=1, day:=1))
                                     LL.Variables.Add(BPVariableName, DatumFeld)
                                 Else
                                     LL.Variables.Add(BPVariableName, CDate("01.01.2200 00:00:00"))
