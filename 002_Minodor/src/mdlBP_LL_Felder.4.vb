@@ -67,9 +67,13 @@ Partial Module mdlBP_LL_Felder
 			Wasserzeichen.GRAPHIC_POSITION = FBGetProgrammParameter("WATERMARK_GRAPHIC_POSITION", FBProgramParameterType.STRING, "APPPARAMETER", Nothing)
 			Wasserzeichen.GRAPHIC_SCALE = FBGetProgrammParameter("WATERMARK_GRAPHIC_SCALE", FBProgramParameterType.DOUBLE, "APPPARAMETER", Nothing)
 			Wasserzeichen.GRAPHIC_TRANSPARENCY = FBGetProgrammParameter("WATERMARK_GRAPHIC_TRANSPARENCY", FBProgramParameterType.STRING, "APPPARAMETER", Nothing)
-			' This line has no fallback like the one on the font colour. A value that does not
-			' convert to Integer throws here.
-			Wasserzeichen.GRAPHIC_TRANSPARENCY_COLOR = Color.FromArgb(FBGetProgrammParameter("WATERMARK_GRAPHIC_TRANSPARENCY_COLOR", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+			' A value that does not convert to Integer is logged, and the settings below are still
+			' read.
+			Try
+				Wasserzeichen.GRAPHIC_TRANSPARENCY_COLOR = Color.FromArgb(FBGetProgrammParameter("WATERMARK_GRAPHIC_TRANSPARENCY_COLOR", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
+			Catch ex As Exception
+				Protokoll.WriteErrorEntry("Beim Versuch den Parameter WATERMARK_GRAPHIC_TRANSPARENCY_COLOR auszulesen gab es einen Fehler." & ex.Message)
+			End Try
 
 			Wasserzeichen.WATERMARK_TEXT.Text = FBGetProgrammParameter("WATERMARK_TEXT", FBProgramParameterType.STRING, "APPPARAMETER", Nothing)
 			Wasserzeichen.WATERMARK_TEXT.Font = String2Font(FBGetProgrammParameter("WATERMARK_TEXT_FONT", FBProgramParameterType.STRING, "APPPARAMETER", Nothing))
@@ -128,9 +132,12 @@ Partial Module mdlBP_LL_Felder
 			Exit Sub
 		End If
 		'Bild aus dem temporärem Artikel Verzeichnis in ein Image Objekt laden
-		Dim fileStream = IO.File.Open(Bildinfo.GET_Bildname_mit_Endung, IO.FileMode.Open)
-		Dim LargeImage = Image.FromStream(fileStream)
-		fileStream.Close()
+		Dim LargeImage As Image
+		Using fileStream = IO.File.Open(Bildinfo.GET_Bildname_mit_Endung, IO.FileMode.Open)
+			Using tmpImage = Image.FromStream(fileStream)
+				LargeImage = New Bitmap(tmpImage)
+			End Using
+		End Using
 		Wasserzeichen.LOGOBILD = LargeImage
 	End Sub
 
