@@ -58,7 +58,8 @@ Module mdlCheckForUpdates
         Updatecheck.ChangeURLPath = "https://www.updates.example/Dateien/V5/" & CSProgrammName & "/" & CSProgrammName & "Change.txt"
         Updatecheck.Silent = False
 
-        Dim CU_Dialog As New FrmCheckforUpdates()
-        CU_Dialog.ShowDialog()
+        Using CU_Dialog As New FrmCheckforUpdates()
+            CU_Dialog.ShowDialog()
+        End Using
     End Sub
 End Module
