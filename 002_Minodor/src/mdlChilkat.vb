@@ -380,9 +380,9 @@ Module mdlChilkat
         End If
         If FTPStatusAnzeigen = True And (Sourcefile.ToLower.EndsWith(".jpg") Or Sourcefile.ToLower.EndsWith(".png") Or Sourcefile.ToLower.EndsWith(".gif")) Then
             Try
-                Dim fs As FileStream = File.Open(Sourcefile, FileMode.Open)
-                ChilkatFTP_FTPIMGStream = Image.FromStream(fs)
-                fs.Close()
+                Using fs As FileStream = File.Open(Sourcefile, FileMode.Open)
+                    ChilkatFTP_FTPIMGStream = Image.FromStream(fs)
+                End Using
             Catch ex As Exception
                 ChilkatFTP_FTPIMGStream = Nothing
             End Try
@@ -391,6 +391,7 @@ Module mdlChilkat
         Try
             Result = ChilkatFTP.PutFile(Sourcefile, Dateiname)
         Catch ex As Exception
+            Result = False
             mdlAllgemein.Meldung = "Ein Fehler ist bei FTPPutfile aufgetreten: " & ex.Message & vbNewLine
             mdlAllgemein.Meldung = mdlAllgemein.Meldung & "Quelle: " & Sourcefile & vbNewLine
             mdlAllgemein.Meldung = mdlAllgemein.Meldung & "Ziel: " & Dateiname
@@ -703,8 +704,9 @@ Module mdlChilkat
             Dim request = CType(WebRequest.Create(FTPLink), FtpWebRequest)
             request.Credentials = New NetworkCredential(Benutzername, Kennwort)
             request.Method = "MDTM" 'WebRequestMethods.Ftp.GetDateTimestamp
-            Dim response = CType(request.GetResponse(), FtpWebResponse)
-            Ergebnis = response.LastModified
+            Using response = CType(request.GetResponse(), FtpWebResponse)
+                Ergebnis = response.LastModified
+            End Using
         Catch ex As Exception
             Meldung = "---Die Uhrzeit der FTP Datei: " & FTPLink & " konnte nicht erkannt werden. " & ex.Message
             Try
@@ -887,7 +889,7 @@ Module mdlChilkat
                     End If
                     bIsDirectory = ChilkatFTP.GetIsDirectory(ndx)
                     If bIsDirectory = True Then
-                        If Rekursiv = True Then
+                        If Rekursiv = True And ChilkatFTP.GetFilename(ndx) <> "." And ChilkatFTP.GetFilename(ndx) <> ".." Then
                             ListeVorhandenerDateien.AddRange(ChilkatFTP_GetFileAndDirList(Pfadname & "/" & ChilkatFTP.GetFilename(ndx), True))
                         End If
                     End If
@@ -1088,10 +1090,12 @@ Module mdlChilkat
             If (Ergeb < 0) Then
                 Meldung = "Es hab ein Fehler beim Versuch die Datei: " & SourceZipFile & " in den Ordner: " & DestinationDirectory & " zu entpacken:" & vbNewLine
                 Meldung = Meldung & ChilkatZIP.LastErrorText
+                ChilkatZIP.CloseZip()
                 If IsNothing(mdlAllgemein.Protokoll) = False Then
                     mdlAllgemein.Protokoll.WriteEntry(mdlAllgemein.Meldung, 999)
                 End If
             Else
+                ChilkatZIP.CloseZip()
                 mdlAllgemein.Meldung = "Daten erfolgreich entpackt"
                 Return True
             End If

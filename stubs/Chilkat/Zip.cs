@@ -129,6 +129,13 @@ namespace Chilkat
             }
         }
 
+        /// <summary>Closes the zip opened by OpenZip.</summary>
+        public void CloseZip()
+        {
+            _entries.Clear();
+            _zipPath = null;
+        }
+
         /// <summary>Extracts the opened zip into dirPath; returns the number of files, or -1.</summary>
         public int Unzip(string dirPath)
         {
