@@ -108,7 +108,11 @@ Partial Module mdlFBDatenbank
         Dim maxwert As Long
         ' The table maximum is read before the sequence is advanced, so the comparison below sees
         ' the value just drawn.
-        maxwert = FBGetMaxNummer(UCase(Tabellenname), UCase(Tabellenfeld))
+        If FBCON Is FB_Tabellen Then
+            maxwert = FBGetMaxNummer(UCase(Tabellenname), UCase(Tabellenfeld))
+        Else
+            maxwert = FBGetLongVALUE("SELECT MAX(" & UCase(Tabellenfeld) & ") FROM " & UCase(Tabellenname), FBCON)
+        End If
 
         ' gen_id advances the sequence even if the value is later discarded. RDB$DATABASE has
         ' exactly one row, so exactly one value is drawn.
@@ -136,10 +140,10 @@ Partial Module mdlFBDatenbank
 
         FB_EXECUTE = False
 
-        ' The sequence is resynchronised only when it has fallen behind the table. With a table
+        ' The sequence is resynchronised only when it has not moved past the table. With a table
         ' maximum of 120 and gen_id returning 100, the generator is set to 122. A result of -1
         ' from a failed gen_id skips this step.
-        If ResultValue < maxwert And ResultValue >= 0 Then
+        If ResultValue <= maxwert And ResultValue >= 0 Then
             fbq = "SET GENERATOR " & Generatorname & " TO " & CStr(maxwert + 2) & ";"
             cmd = New FbCommand(fbq, FBCON)
             k = 0
@@ -150,7 +154,8 @@ Partial Module mdlFBDatenbank
             FB_EXECUTE = True
 
             Try
-                ResultValue = LongNotDBNull(cmd.ExecuteScalar, 0)
+                cmd.ExecuteNonQuery()
+                ResultValue = maxwert + 2
             Catch ex As Exception
                 Meldung = ex.Message & vbCrLf & GetCallingProcedure()
                 Try
@@ -343,9 +348,9 @@ getout:
             End If
         End If
 
-        ' The statement's result is not checked; the function reports True either way.
+        ' The function reports the statement's result.
         Dim perle As String = ""
-        FBExecuteSQLNonQuery(cmdstr, FB_Connection, perle)
+        FBInitField = FBExecuteSQLNonQuery(cmdstr, FB_Connection, perle)
 
     End Function
 
@@ -399,7 +404,8 @@ getout:
             Case FBFeldtypen.TIMESTAMP
                 cmdstr = cmdstr & "TIMESTAMP"
             Case FBFeldtypen.BYTE
-                cmdstr = cmdstr & "BYTE"
+                ' BYTE is stored as SMALLINT.
+                cmdstr = cmdstr & "SMALLINT"
             Case FBFeldtypen.MEMO
                 ' The memo type text ends with its own semicolon, which is why NOT NULL is never
                 ' appended for MEMO.
