@@ -37,7 +37,7 @@ Partial Module mdlFBDatenbank
         If IsNothing(FB_Connection) Then FB_Connection = FB_Tabellen
 
         ' An index that does not exist counts as deleted.
-        If FBExistsIndex("", Indexname, Nothing) = False Then Return True
+        If FBExistsIndex("", Indexname, FB_Connection) = False Then Return True
         Dim STRSQL As String = "DROP INDEX """ & UCase(Indexname) & """;"
         If FBExecuteSQLNonQuery(STRSQL, FB_Connection, "") = True Then
             Return True
@@ -82,7 +82,7 @@ Partial Module mdlFBDatenbank
             Else
                 ' With a field name, a trigger whose full name equals Feldname also matches. Only
                 ' the first match is dropped.
-                If InStr(Triggername, "TG_" & UCase(Tabellenname) & "_" & Feldname) > 0 Or Triggername.ToUpper = Feldname.ToUpper Then
+                If InStr(Triggername, "TG_" & UCase(Tabellenname) & "_" & UCase(Feldname)) > 0 Or Triggername.ToUpper = Feldname.ToUpper Then
                     STRSQL = "DROP TRIGGER " & Triggername
                     FBExecuteSQLNonQuery(STRSQL, FB_Connection, "")
                     GoTo SCHLUSS
@@ -134,9 +134,9 @@ SCHLUSS:
                 If InStr(Generatorname, "G" & UCase(kurzname) & "_") > 0 Then
                     STRSQL = "DROP SEQUENCE " & Generatorname
                     Try
-                        FB_Command = New FbCommand(STRSQL, FB_Tabellen)
-                        FB_Command.ExecuteNonQuery()
-                        FB_Command.Dispose()
+                        Using FB_DropCommand As New FbCommand(STRSQL, FB_Connection)
+                            FB_DropCommand.ExecuteNonQuery()
+                        End Using
                     Catch ex As Exception
 
                     End Try
@@ -145,9 +145,9 @@ SCHLUSS:
                 If InStr(Generatorname, "G" & UCase(kurzname) & "_" & UCase(Feldname)) > 0 Then
                     STRSQL = "DROP SEQUENCE " & Generatorname
                     Try
-                        FB_Command = New FbCommand(STRSQL, FB_Tabellen)
-                        FB_Command.ExecuteNonQuery()
-                        FB_Command.Dispose()
+                        Using FB_DropCommand As New FbCommand(STRSQL, FB_Connection)
+                            FB_DropCommand.ExecuteNonQuery()
+                        End Using
                     Catch ex As Exception
 
                     End Try
@@ -288,8 +288,9 @@ SCHLUSS:
         proc.Start()
         ' Both streams are read to the end before WaitForExit, so the call blocks until gbak
         ' finishes and closes its output.
+        Dim FB_ErrTask As System.Threading.Tasks.Task(Of String) = proc.StandardError.ReadToEndAsync()
         FB_OutBackup = proc.StandardOutput.ReadToEnd
-        FB_ErrBackup = proc.StandardError.ReadToEnd
+        FB_ErrBackup = FB_ErrTask.Result
         proc.WaitForExit()
         Try
             proc.Dispose()
@@ -380,8 +381,9 @@ SCHLUSS:
         proc.StartInfo.RedirectStandardOutput = True
         proc.StartInfo.RedirectStandardError = True
         proc.Start()
+        Dim FB_ErrTask As System.Threading.Tasks.Task(Of String) = proc.StandardError.ReadToEndAsync()
         FB_OutBackup = proc.StandardOutput.ReadToEnd
-        FB_ErrBackup = proc.StandardError.ReadToEnd
+        FB_ErrBackup = FB_ErrTask.Result
         proc.WaitForExit()
 
         Try
