@@ -23,7 +23,8 @@ Partial Module mdlFBDatenbank
     Param1.Value = IDValue
     Param2.Value = My.User.Name & "|" & My.Computer.Name & "|" & System.Diagnostics.Process.GetCurrentProcess.Id.ToString
 
-    ' Database errors propagate to the caller; the result and the Dispose below are then skipped.
+    ' Database errors propagate to the caller; the result below is then skipped.
+    Try
     fbcmd.ExecuteNonQuery()
 
     ' Only a positive ROWCOUNT counts as success; zero means no row was affected. ROWCOUNT must
@@ -34,8 +35,10 @@ Partial Module mdlFBDatenbank
       FBDS_Loeschen = False
     End If
 
+    Finally
     'Verbindungsobjekt zerstören
     Try : fbcmd.Dispose() : Catch ex As Exception
+    End Try
     End Try
 
   End Function
@@ -66,6 +69,7 @@ Partial Module mdlFBDatenbank
     ' identify the lock holder.
     Param2.Value = My.User.Name & "|" & My.Computer.Name & "|" & System.Diagnostics.Process.GetCurrentProcess.Id.ToString
 
+    Try
     fbcmd.ExecuteNonQuery()
 
     If CInt(Param3.Value) > 0 Then
@@ -74,8 +78,10 @@ Partial Module mdlFBDatenbank
       FBLOCK_LOESEN = False
     End If
 
+    Finally
     'Verbindungsobjekt zerstören
     Try : fbcmd.Dispose() : Catch ex As Exception
+    End Try
     End Try
 
   End Function
@@ -148,6 +154,7 @@ Partial Module mdlFBDatenbank
 
     Dim Mainliste As New ArrayList
     dbreader = dbcmd.ExecuteReader()
+    Try
     While dbreader.Read
       Dim Tabellenname As String = Trim(CStr(dbreader.Item("RDB$RELATION_NAME")))
 
@@ -156,24 +163,28 @@ Partial Module mdlFBDatenbank
         & "FROM " & Tabellenname & " " _
         & "WHERE (((" & Tabellenname & ".Lockdatetime) Is Not Null) AND ((" & Tabellenname & ".Lockinfo) Is Not Null));"
 
-      dbcmd = New FirebirdSql.Data.FirebirdClient.FbCommand(DBCommandtext, fbcon)
-      dbcmd.CommandType = CommandType.TableDirect
-      dbreader2 = dbcmd.ExecuteReader()
+      Dim dbcmd2 As FirebirdSql.Data.FirebirdClient.FbCommand = New FirebirdSql.Data.FirebirdClient.FbCommand(DBCommandtext, fbcon)
+      dbcmd2.CommandType = CommandType.Text
+      dbreader2 = dbcmd2.ExecuteReader()
       If Not IsNothing(dbreader2) Then
         While dbreader2.Read
           ' Example entry: the lock time, then "|", then the marker in the form
           ' user|computer|process id.
           Mainliste.Add(CStr(dbreader2.Item("Lockdatetime")) & "|" & CStr(dbreader2.Item("Lockinfo")))
         End While
+        dbreader2.Close()
       End If
+      dbcmd2.Dispose()
 
     End While
+    Finally
     dbreader.Close()
 
 
 
     'Verbindungsobjekt zerstören
     Try : dbcmd.Dispose() : Catch ex As Exception
+    End Try
     End Try
 
     FBLOCK_ALLE_AUSLESEN = Mainliste
