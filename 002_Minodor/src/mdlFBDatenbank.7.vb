@@ -285,9 +285,9 @@ Partial Module mdlFBDatenbank
                 Meldung = "ExecuteScalar: " & vbNewLine & Sql & vbNewLine & ex.Message & vbNewLine & GetCallingProcedure()
                 Try
                     If Not IsNothing(Protokoll) Then Protokoll.WriteErrorEntry(Meldung)
-                    ' Any other failure leaves Nothing, which sends it into the insert branch
-                    ' below.
-                    Parameterwert = Nothing
+                    ' Any other failure gives DBNull, so no row is inserted and the type's
+                    ' default is returned below.
+                    Parameterwert = DBNull.Value
                 Catch ex2 As Exception
 
                 End Try
