@@ -195,16 +195,16 @@ Partial Module mdlFBDatenbank
                     End If
                     SQLQuery1 &= column & " = " & value
                     Paraname = Mid(ctl.Name, 4).ToUpper
+                    SQLQuery1 &= " where paraname = '" & Paraname & "';"
+                    FBExecuteSQLNonQuery(SQLQuery1, FBCON, "")
                 End If
-                SQLQuery1 &= " where paraname = '" & Paraname & "';"
-                FBExecuteSQLNonQuery(SQLQuery1, FBCON, "")
             ElseIf ctl.Name.StartsWith("dtp", StringComparison.CurrentCultureIgnoreCase) Then
                 column = "DATEVALUE"
                 If ctl.GetType.ToString = "System.Windows.Forms.DateTimePicker" Then
                     datum = CType(ctl, DateTimePicker).Value
                 End If
 
-                SQLQuery1 &= column & " = '" & datum & "'"
+                SQLQuery1 &= column & " = '" & datum.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "'"
                 Paraname = Mid(ctl.Name, 4).ToUpper
                 SQLQuery1 &= " where paraname = '" & Paraname & "';"
                 FBExecuteSQLNonQuery(SQLQuery1, FBCON, "")
