@@ -65,12 +65,13 @@ Partial Module mdlFBDatenbank
             GoTo hell
         End If
 
-        SQL = "Select RDB$COLLATION_ID from RDB$Collations where RDB$Collations.RDB$COLLATION_NAME='" & ZielCollate.Replace("'", "''") & "';"
-        Dim CollateID As Integer = FBGetIntegerVALUE(SQL, FBCON)
-        If CollateID = 0 Then
+        SQL = "Select count(*) from RDB$Collations where RDB$Collations.RDB$COLLATION_NAME='" & ZielCollate.Replace("'", "''") & "';"
+        If FBGetIntegerVALUE(SQL, FBCON) <= 0 Then
             If Not IsNothing(Protokoll) Then Protokoll.WriteEntry("Die Ziel Collation: " & ZielCollate & " konnte nicht gefunden werden - hier wird abgebrochen.", 999)
             GoTo hell
         End If
+        SQL = "Select RDB$COLLATION_ID from RDB$Collations where RDB$Collations.RDB$COLLATION_NAME='" & ZielCollate.Replace("'", "''") & "';"
+        Dim CollateID As Integer = FBGetIntegerVALUE(SQL, FBCON)
 
         ' Selects only user columns of this table (SYSTEM_FLAG = 0). These are CHAR (14) or
         ' VARCHAR (37) columns with at least 200 characters, and text blobs (261, subtype 1).
