@@ -115,9 +115,9 @@ Partial Module mdlFBDatenbank
     ''' <remarks></remarks>
     Public Function FBConnectToDatabase(CString As String) As Boolean
 
-        ' Only the first successful assignment creates the connection. Later calls return True
-        ' without looking at CString, even when it names another database.
-        If Not IsNothing(FB_Tabellen) Then Return True
+        ' The connection is created again only while none exists or the existing one is closed.
+        ' Otherwise later calls return True without looking at CString, even when it names another database.
+        If Not IsNothing(FB_Tabellen) AndAlso FB_Tabellen.State <> ConnectionState.Closed Then Return True
         Try
 
             FB_Tabellen = New FirebirdSql.Data.FirebirdClient.FbConnection(CString)
@@ -346,13 +346,14 @@ Partial Module mdlFBDatenbank
                 ' Int16 columns that have no default get False, so new rows bound to checkboxes
                 ' start unchecked instead of DBNull. Errors in this step are ignored and do not
                 ' change the return value.
-                For Zähler1 = 0 To DatasetBezeichnung.Tables.Item(Tabellenname).Columns.Count - 1
+                Dim DSTabelle As String = If(DatasetTablename <> "", DatasetTablename, Tabellenname)
+                For Zähler1 = 0 To DatasetBezeichnung.Tables.Item(DSTabelle).Columns.Count - 1
 
-                    If DatasetBezeichnung.Tables.Item(Tabellenname).Columns.Item(Zähler1).DataType.ToString = "System.Int16" Then
+                    If DatasetBezeichnung.Tables.Item(DSTabelle).Columns.Item(Zähler1).DataType.ToString = "System.Int16" Then
 
-                        If DatasetBezeichnung.Tables.Item(Tabellenname).Columns.Item(Zähler1).DefaultValue Is System.DBNull.Value Then
+                        If DatasetBezeichnung.Tables.Item(DSTabelle).Columns.Item(Zähler1).DefaultValue Is System.DBNull.Value Then
 
-                            DatasetBezeichnung.Tables.Item(Tabellenname).Columns.Item(Zähler1).DefaultValue = False
+                            DatasetBezeichnung.Tables.Item(DSTabelle).Columns.Item(Zähler1).DefaultValue = False
 
                         End If
                     End If
@@ -561,6 +562,8 @@ Partial Module mdlFBDatenbank
 
             End Try
 
+            FB_EXECUTE = False
+
         End If
 
         Try
@@ -568,8 +571,6 @@ Partial Module mdlFBDatenbank
         Catch ex As Exception
 
         End Try
-
-        FB_EXECUTE = False
 
     End Function
 
