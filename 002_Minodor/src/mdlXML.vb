@@ -28,8 +28,8 @@ Module MdlXML
         Return xml
     End Function
     ''' <summary>
-    ''' Exceptions from Load and Validate are only shown in a message box. The result is an empty
-    ''' string when no schema error was collected.
+    ''' Exceptions from Load and Validate are shown in a message box and their text is returned.
+    ''' The result is an empty string when no schema error was collected.
     ''' </summary>
     Public Function XMLDokument_mit_XSD_pruefen(xmlfilepath As String, xsdfilepath As String) As String
         'Objekte für das XML Dokument initialisieren, OHNE Def des XSD-Schemas
@@ -39,6 +39,7 @@ Module MdlXML
             xml.Load(xmlfilepath)
         Catch ex As Exception
             MessageBox.Show("Fehler beim Prüfen der XML Datei: " + xmlfilepath + " " + ex.Message)
+            Return "Fehler beim Prüfen der XML Datei: " + xmlfilepath + " " + ex.Message
         End Try
 
         ' XML Dokument mit Schema/XSD-Fileversehen
@@ -50,6 +51,7 @@ Module MdlXML
             xml.Validate(AddressOf validationErrors.ValidationEventHandler)
         Catch ex As Exception
             MessageBox.Show("Beim Vergleich der XML Datei mit der Schemadatei iste in Fehler aufgetreten: " + ex.Message)
+            Return "Beim Vergleich der XML Datei mit der Schemadatei iste in Fehler aufgetreten: " + ex.Message
         End Try
 
 
