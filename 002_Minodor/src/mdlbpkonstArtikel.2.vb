@@ -147,7 +147,7 @@ Partial Module mdlbpkonstArtikel
                 Try
                     Dim test As String
                     test = CType(BPArtikel.Fields("Bez" & i.ToString), WelbeVex.AutoField).Text
-                    AnzahlBez = AnzahlBez + 1
+                    AnzahlBez = i
                 Catch ex2 As Exception
                     Meldung = "auf die " & i.ToString & ". Artikelbezeichnung konnte nicht mehr zugegriffen werden - somit sind es: " & AnzahlBez.ToString & " Artikelbezeichnungen."
                     Protokoll.WriteEntryProcedure(Meldung, 999)
