@@ -27,9 +27,13 @@ Partial Module mdlbpkonstArtikel
         BPArtikel.Indices("Nr").Select()
         BPArtikel.EditKey()
         BPARTIKEL_ARTNR.AsString = QuellArtNr
-        ' Positions BPArtikel on the source article. Every field below is read from whatever
-        ' record this lands on.
-        BPArtikel.GotoKey()
+        ' Positions BPArtikel on the source article. Every field below is read from that
+        ' record. If it is not found, the copy ends here.
+        If Not BPArtikel.GotoKey() Then
+            Meldung = "Der Quellartikel wurde nicht gefunden: " & QuellArtNr
+            Protokoll.writeErrorEntry("BPArtikel_Kopieren: " & Meldung)
+            Exit Function
+        End If
 
         Try
             ' Appending on BPArtikel2 keeps BPArtikel on the source record while the copy is
@@ -140,8 +144,8 @@ NaechstesFeld:
         BPArtikel2_ArtNr.Text = Zielartnr
 
         Try
-            ' If this Post fails, the error is logged and the function still goes on to copy
-            ' suppliers and stock to the target number.
+            ' If this Post fails, the error is logged and the copy ends without suppliers
+            ' and stock.
             BPArtikel2.Post()
             BPArtikel_Kopieren = True
             Meldung = "Tabelle Artikel erfolgreich angelegt."
@@ -152,6 +156,7 @@ NaechstesFeld:
             BPArtikel_Kopieren = False
             Meldung = "Tabelle Artikel: Es gab einen Fehler: " & ex.Message
             Protokoll.writeEntry("mdlBPNexT BPArtikel_Kopieren: " & Meldung, 999)
+            Exit Function
         End Try
 
 
@@ -383,7 +388,11 @@ NaechstesFeld:
         BPArtikel2_ArtNr.AsString = Zielartnr
         ' Puts BPArtikel2 on the newly posted article, so the pictures are written to the target,
         ' not to the source.
-        BPArtikel2.GotoKey()
+        If Not BPArtikel2.GotoKey() Then
+            Meldung = "Der Zielartikel wurde nicht gefunden: " & Zielartnr
+            Protokoll.writeErrorEntry("BPArtikel_Kopieren: " & Meldung)
+            Exit Function
+        End If
         ' Picture slots run from 1 up to the unlocked count. With a count of 0 nothing is copied.
         For i = 1 To mdlBPNext.BPAnzahl_freigeschalteter_Artikelbilder
             With BPBildstruktur
