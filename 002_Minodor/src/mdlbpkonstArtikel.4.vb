@@ -82,18 +82,17 @@ Partial Module mdlbpkonstArtikel
         End If
     End Function
     ''' <summary>
-    ''' On a failed Post the record is cancelled and, after 5 s, put back into edit mode. If that
+    ''' On a failed Post the record keeps its changes and, after 5 s, Post is tried again. If that
     ''' succeeds, the function goes on to the commit step and returns "".
     ''' </summary>
     Public Function BPArtikel_POST_Transaction() As String
         Try
             BPArtikel.Post()
         Catch ex As Exception
-            BPArtikel.Cancel()
             Meldung = "(1) Es gab einen Fehler beim Versuch einen Datensatz der Tabelle Artikel zu editieren." & vbNewLine & ex.Message
             System.Threading.Thread.Sleep(5000)
             Try
-                BPArtikel.Edit()
+                BPArtikel.Post()
             Catch ex2 As Exception
                 BPArtikel.Cancel()
                 Meldung = Meldung & vbNewLine
