@@ -489,9 +489,14 @@ Public Class FrmWarenimport
         BPVorgangpositionArchiv.Indices("Nr").Select()
         BPVorgangpositionArchiv.SetKey()
         BPVorgangpositionArchiv.Fields("BelegNr").AsString = DemoBelegNr
-        ' CInt raises an exception for a non-numeric position text such as "abc". This method has
-        ' no handler around it.
-        BPVorgangpositionArchiv.Fields("ZeilenNr").AsInteger = CInt(DemoPosNr)
+        ' A non-numeric position text such as "abc" is reported like a position that is not found.
+        Try
+            BPVorgangpositionArchiv.Fields("ZeilenNr").AsInteger = CInt(DemoPosNr)
+        Catch ex As Exception
+            LblMeldung.Text = "<DIE DEMO ZEILENPOSITION KANN NICHT GEFUNDEN WERDEN - BITTE GÜLTIGE ZEILENNR EINTRAGEN>"
+            LblMeldung.Visible = True
+            GoTo Fehler
+        End Try
         If Not BPVorgangpositionArchiv.GotoKey Then
             LblMeldung.Text = "<DIE DEMO ZEILENPOSITION KANN NICHT GEFUNDEN WERDEN - BITTE GÜLTIGE ZEILENNR EINTRAGEN>"
             GoTo Fehler
