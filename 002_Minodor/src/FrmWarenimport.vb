@@ -667,8 +667,7 @@ Fehler:
         BoolWert = False
         Try
             ' The edited formula comes back in FormularText. Any exception from here on is
-            ' swallowed by the empty Catch below, which leaves the text box and preview as they
-            ' were.
+            ' logged and shown by the Catch below.
             LL.Core.LlDlgEditLine(Me.Handle, FormularText, accFieldsTypeSet, FeldArt, BoolWert)
 
             ' Chr(164) in the edited text is turned into line breaks before the formula goes back
@@ -785,6 +784,8 @@ Fehler:
             End If
             SetVorschau()
         Catch ex As Exception
+            Protokoll.WriteErrorEntry("Warenimport FXButtonClick " & ex.Message)
+            MessageBox.Show("Die Formel konnte nicht übernommen werden: " & ex.Message)
         End Try
 
     End Sub
