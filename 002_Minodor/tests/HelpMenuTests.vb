@@ -114,6 +114,12 @@ Public Class HelpMenuTests
             Assert.DoesNotContain("V:4509", shown(0))
             Assert.Equal("https://www.updates.example/Minodor4510.exe", shown(1))
         End Using
+        ' Without the change log on the server the dialog says that it cannot be loaded.
+        Using http As New LocalHttpServer
+            http.Add(PhpUrl, "4510")
+            Dim shown = CloseUpdateDialog(OpenByMenu(Of Minodor.FrmCheckforUpdates)(Function(m) m.ToolStripMenuItemAufNeueProgrammversionPrüfen))
+            Assert.StartsWith("Die Datei mit den aktuellen Versionsänderungen kann nicht geladen werden.", shown(0))
+        End Using
     End Sub
 
     <Fact>

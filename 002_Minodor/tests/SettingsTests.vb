@@ -143,6 +143,14 @@ Public Class SettingsTests
         ' Opening the folder fails under Mono; the page stays usable.
         ProgramHarness.OnUi(Sub() v.CmdcsvOrdnerÖffnen.PerformClick())
 
+        ' Skipping without a limit shows all rows after the first 2.
+        ProgramHarness.OnUi(Sub()
+                                v.TxtSQL_FBExportLimiter.Text = ""
+                                Raise(v.CmdLimiter, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+                            End Sub)
+        Assert.Equal("Select SKIP 2 * from ""APPPARAMETER"";", ProgramHarness.OnUi(Function() v.txtSQLQuery.Text))
+        Assert.Equal(ProgramHarness.OnUi(Function() Minodor.FBGetRecordcount("APPPARAMETER", "")) - 2, ProgramHarness.OnUi(Function() v.DGVFBSQL.Rows.Count))
+
         ' SQL lines: refused while locked, executed after the second unlock.
         ProgramHarness.OnUi(Sub() v.TC_FBSQL.SelectedTab = v.TP_FBSQLStatement)
         ProgramHarness.OnUi(Sub() v.RTFSQLStatement.Text = "update or insert into APPPARAMETER (PARANAME, STRINGVALUE) values ('TESTSQL1', 'Z""1') matching (PARANAME)" & vbLf &
@@ -153,6 +161,7 @@ Public Class SettingsTests
         Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.OnUi(Function() v.PanelSQLFreischaltung.BackColor = Drawing.Color.LightGreen)))
         ProgramHarness.Answers.Enqueue(DialogResult.Yes)
         ProgramHarness.OnUi(Sub() v.CmdSQLStatement.PerformClick())
+        Assert.Contains("Es wurden insgesamt: 2 SQL Abfragen gefunden.", ProgramHarness.MessagesText())
         Assert.Equal({"Z""1", "a" & vbCrLf & "b"}, ProgramHarness.OnUi(Function() {Minodor.FBGetProgrammParameter("TESTSQL1", Minodor.FBProgramParameterType.STRING), Minodor.FBGetProgrammParameter("TESTSQL2", Minodor.FBProgramParameterType.STRING)}))
         ProgramHarness.OnUi(Sub() hub.CmdExit.PerformClick())
         Directory.Delete(folder, True)

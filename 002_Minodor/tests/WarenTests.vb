@@ -57,13 +57,14 @@ Public Class WarenTests
                                      End Sub)
     End Sub
 
-    Private Shared Function Stammdaten(hub As Minodor.FrmEinstAllgemein) As Minodor.FrmStammdaten
+    Private Shared Function Stammdaten(hub As Minodor.FrmEinstAllgemein, Optional file As String = Nothing) As Minodor.FrmStammdaten
+        If file Is Nothing Then file = MasterFile
         Dim s = SettingsTests.Page(Of Minodor.FrmStammdaten)(hub.CmdStammdaten)
         ProgramHarness.Answers.Enqueue(DialogResult.Yes)
         ProgramHarness.Answers.Enqueue(DialogResult.Yes)
-        ChooseFile(MasterFile)
+        ChooseFile(file)
         ProgramHarness.PostUi(Sub() s.cmdImport.PerformClick())
-        Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.OnUi(Function() s.TxtStammdatenEinlesedatei.Text = MasterFile)), ProgramHarness.MessagesText())
+        Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.OnUi(Function() s.TxtStammdatenEinlesedatei.Text = file)), ProgramHarness.MessagesText())
         Answered("Stammdaten übernehmen ?")
         Return s
     End Function
@@ -122,6 +123,13 @@ Public Class WarenTests
         Assert.Equal("Wein aus frischen Weintrauben, Qualitaetswein", ProgramHarness.OnUi(Function() Minodor.FBGetOneStringValue("select TEXT1 from STAMMDATEN where WARENNR='22042111'")).TrimEnd())
         Assert.Equal(4, ProgramHarness.OnUi(Function() s.DGVStammdaten.Rows.Count))
         Assert.Equal("Anzahl: 4", ProgramHarness.OnUi(Function() s.DGVStammdaten.StatusRowText))
+
+        ' The same file with LF line ends is read in whole as well.
+        Dim lf = Path.Combine(Path.GetTempPath(), "SOVA_LF.txt")
+        File.WriteAllText(lf, File.ReadAllText(MasterFile).Replace(vbCrLf, vbLf))
+        ProgramHarness.ClearMessages()
+        Stammdaten(hub, lf)
+        Assert.Equal(4, ProgramHarness.OnUi(Function() Minodor.FBGetRecordcount("STAMMDATEN", "")))
         ProgramHarness.OnUi(Sub() hub.CmdExit.PerformClick())
     End Sub
 
@@ -224,6 +232,15 @@ Public Class WarenTests
                                           End Function)
         Dim formula = "if(Vorgangarchiv.Art<>" & numbers(0) & ",false," & vbCrLf & "if(Vorgangarchiv.LiLand<>" & numbers(1) & ",false,true))"
         Assert.Equal(formula, ProgramHarness.OnUi(Function() a.TxtFXFormel.Text))
+        ' With no country checked only the type test is written.
+        ProgramHarness.OnUi(Sub()
+                                For Each item As PureComponents.EntrySet.Lists.MultiListItem In a.MultiListLänder.Items
+                                    item.CheckState = CheckState.Unchecked
+                                Next
+                                a.CmdFXFormelGenerieren.PerformClick()
+                            End Sub)
+        Assert.Equal("if(Vorgangarchiv.Art<>" & numbers(0) & ",false," & vbCrLf & "true)", ProgramHarness.OnUi(Function() a.TxtFXFormel.Text))
+        ProgramHarness.OnUi(Sub() a.TxtFXFormel.Text = formula)
 
         ProgramHarness.OnUi(Sub() a.CmdOK.PerformClick())
         Assert.Equal(formula, ProgramHarness.OnUi(Function() p.TxtExport_Vorgangbedingung.Text))
