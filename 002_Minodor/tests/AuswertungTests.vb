@@ -2,7 +2,7 @@ Imports System.Globalization
 Imports System.Text
 Imports FirebirdSql.Data.FirebirdClient
 
-' J5: the Auswertung (main menu), on May 2024 of stubs/ERP/erpdata.xml: export invoices to AT and FR
+' The Auswertung (main menu), on May 2024 of stubs/ERP/erpdata.xml: export invoices to AT and FR
 ' (6th) and to IT (14th, lines with an article without goods number and one missing in the ERP), a
 ' domestic invoice and an import from CN (both left out by the conditions), an import from NL (14th).
 Public Class AuswertungTests

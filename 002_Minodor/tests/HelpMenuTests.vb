@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports System.Threading
 
-' J7, J9: the "?" menu of the main form (update check, change log, Fernwartung, feedback) against
+' The "?" menu of the main form (update check, change log, Fernwartung, feedback) against
 ' servers on this machine, and the error mail.
 Public Class HelpMenuTests
 

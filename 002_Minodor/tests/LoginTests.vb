@@ -1,7 +1,7 @@
 Imports System.Diagnostics
 Imports System.Threading
 
-' J2-J4, J8: login form load, login, licence question, main form, switches.
+' Login form load, login, licence question, main form, switches.
 Public Class LoginTests
 
     Private Shared ReadOnly ProgramInTests As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Minodor.exe")

@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-' J6 a, b, e: the settings hub (main menu Konfiguration/Einstellungen) with its pages Parameter,
+' The settings hub (main menu Konfiguration/Einstellungen) with its pages Parameter,
 ' ERP fields read-in and the Firebird DB view.
 Public Class SettingsTests
 

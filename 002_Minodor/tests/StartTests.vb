@@ -1,7 +1,7 @@
 Imports System.Diagnostics
 Imports System.Threading
 
-' J1: the program started by the README's start command.
+' The program started by the README's start command.
 Public Class StartTests
 
     Friend Shared ReadOnly RepoRoot As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", ".."))

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Threading
 Imports combit.ListLabel19
 
-' J6 c, d: the Stammdaten page (master file import, article check, error lists, replacing a number)
+' The Stammdaten page (master file import, article check, error lists, replacing a number)
 ' and the Warenexport / Warenimport pages (sample document, preview, FX editor, Vorgabe,
 ' Formelassistent) of the settings hub, and the formula rules these pages rest on.
 Public Class WarenTests
