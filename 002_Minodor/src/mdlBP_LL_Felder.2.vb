@@ -47,8 +47,8 @@ Partial Module mdlBP_LL_Felder
 				End Try
 			Case "INTEGER", "DOUBLE"
 				Try
-					Dim iZahlwert As Double = ll_fxwert.FXWert
-					If iZahlwert = -12345 Then
+					Dim Zahlwert As Double = ll_fxwert.FXWert
+					If Zahlwert = -12345 Then
 						Protokoll.WriteEntryProcedure(ll_fxwert.Zieltabelle & ": " & ll_fxwert.FeldTyp.ToUpper & " Feld wird nicht angepasst - der Wert ist -12345 und triggert damit den INAKTIV Haken", 10)
 						Return True
 					End If
