@@ -183,10 +183,8 @@ Module LL19
                     ' after the prefix sits at StartPD + Len(prefix).
                     For i As Integer = StartPD + Len(Tabelle & ".") To RestString.Length
                         EinzelChar = Mid(RestString, i, 1)
-                        ' The input was upper-cased, so only codes 48-57 (digits), 65-90 (A-Z) and
-                        ' 95 (underscore) continue a name. Any other character ends it. In VB And
-                        ' binds tighter than Or, so each range pair is tested as a unit.
-                        If (Asc(EinzelChar) > 47 And Asc(EinzelChar) < 58 Or Asc(EinzelChar) > 64 And Asc(EinzelChar) < 91 Or Asc(EinzelChar) = 95) Then
+                        ' Any character that is not part of a name ends it.
+                        If LL_IstNamenszeichen(EinzelChar) Then
                             Ergstring &= EinzelChar
                         Else
                             Exit For
@@ -218,6 +216,8 @@ Module LL19
         Return TabellenListe
     End Function
 
+    ' The input is upper-cased, so only codes 48-57 (digits), 65-90 (A-Z) and 95 (underscore)
+    ' belong to a name. In VB And binds tighter than Or, so each range pair is tested as a unit.
     Private Function LL_IstNamenszeichen(Zeichen As String) As Boolean
         Return (Asc(Zeichen) > 47 And Asc(Zeichen) < 58 Or Asc(Zeichen) > 64 And Asc(Zeichen) < 91 Or Asc(Zeichen) = 95)
     End Function
