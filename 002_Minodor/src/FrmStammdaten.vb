@@ -106,10 +106,13 @@ Public Class FrmStammdaten
             FBExecuteSQLNonQuery(SQLString, Nothing, fehlermeldung)
 
             DGVStammdaten.DataSource = Nothing
-            ' Progress is sized from the same line read that the import loop uses. zaehler ends
-            ' at line count + 1, so Maximum = maxlines + 1 keeps Value within range. For 3 lines,
-            ' maxlines is 3, Maximum is 4 and zaehler ends at 4.
-            maxlines = System.IO.File.ReadAllLines(dateiname, System.Text.Encoding.Default).Length
+            ' The file is read with the system ANSI code page. A file in another encoding would
+            ' garble the umlauts in the texts.
+            Dim readFileText() As String = System.IO.File.ReadAllLines(dateiname, System.Text.Encoding.Default)
+            ' Progress is sized from the lines the import loop reads. zaehler ends at line count
+            ' + 1, so Maximum = maxlines + 1 keeps Value within range. For 3 lines, maxlines is 3,
+            ' Maximum is 4 and zaehler ends at 4.
+            maxlines = readFileText.Length
             pBarFortschritt.Minimum = 0
             pBarFortschritt.Maximum = maxlines + 1
             pBarFortschritt.Value = 0
@@ -119,10 +122,6 @@ Public Class FrmStammdaten
             createstring = "Insert into stammdaten (WARENNR,TEXT1,TEXT2,TEXT3,MASSEINHEITTEXT,MASSEINHEITCODE) "
             insertstring = createstring
             zaehler = 1
-            Dim readFileText() As String
-            ' The file is read with the system ANSI code page. A file in another encoding would
-            ' garble the umlauts in the texts.
-            readFileText = System.IO.File.ReadAllLines(dateiname, System.Text.Encoding.Default)
             For Each line As String In readFileText
                 createstring = createstring & " Select "
                 ' The file has fixed-width columns and Mid is 1-based. Goods number is in 1-8,
