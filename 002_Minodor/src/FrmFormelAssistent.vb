@@ -135,12 +135,11 @@ Public Class FrmFormelAssistent
         Next
         If LänderAngehakt = True Then
             LänderVorgangarten = Microsoft.VisualBasic.Left(LänderVorgangarten, LänderVorgangarten.Length - 5)
-            LänderVorgangarten = LänderVorgangarten & ",false,"
+            LänderVorgangarten = LänderVorgangarten & ",false,true)"
         Else
             ' No country test was written: drop the "if(" opened for it.
-            LänderVorgangarten = Microsoft.VisualBasic.Left(LänderVorgangarten, LänderVorgangarten.Length - 3)
+            LänderVorgangarten = Microsoft.VisualBasic.Left(LänderVorgangarten, LänderVorgangarten.Length - 3) & "true"
         End If
-        LänderVorgangarten = LänderVorgangarten & If(LänderAngehakt, "true)", "true")
         If VorgangartenAngehakt = True Then LänderVorgangarten = LänderVorgangarten & ")"
         TxtFXFormel.Text = LänderVorgangarten
     End Sub
