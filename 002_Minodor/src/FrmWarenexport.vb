@@ -636,6 +636,7 @@ NachNichtGefunden:
             ' CmdExport_Gewicht gives "export_gewicht", which matches TxtExport_Gewicht. The
             ' comparison is lowercased, so cmdExport_ArtikelNichtMelden matches as well.
             If ctl.Name.ToLower = "txt" + Mid(friendlyname.ToLower, 4) Then
+                AktuellesControl = ctl
                 ctl.Focus()
                 Exit For
             End If
@@ -643,8 +644,8 @@ NachNichtGefunden:
 
         'Ergebnistyp der Formel je nach Feld
         Dim TypeToFind As LlFieldType
-        ' AktuellesControl is the box focused above through FeldGotFocus. Shown sets the
-        ' Vorgangbedingung box as its starting value.
+        ' AktuellesControl is the box set and focused above. Shown sets the Vorgangbedingung box
+        ' as its starting value.
         Select Case CType(AktuellesControl, TextBox).Name.ToLower
             ' Both fields must yield true or false according to their labels, so they share one
             ' result type.

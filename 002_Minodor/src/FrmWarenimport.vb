@@ -614,9 +614,10 @@ Fehler:
         For Each ctl In AlleControls
             ' Maps the clicked FX button to its text box by swapping the first three characters.
             ' For example "CmdImport_Gewicht" becomes "txt" & "import_gewicht", which is
-            ' "txtimport_gewicht". Focusing that box runs FeldGotFocus, which makes it
-            ' AktuellesControl before the code below reads it.
+            ' "txtimport_gewicht". That box becomes AktuellesControl here, because FeldGotFocus
+            ' leaves it unchanged while no sample position is loaded.
             If ctl.Name.ToLower = "txt" & Mid(FXButtonName.ToLower, 4) Then
+                AktuellesControl = ctl
                 ctl.Focus()
                 Exit For
             End If

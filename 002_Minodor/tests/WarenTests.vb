@@ -210,6 +210,30 @@ Public Class WarenTests
     End Sub
 
     <Fact>
+    Public Sub FxButtonBeforeASamplePositionIsChosenEditsItsOwnBox()
+        Dim hub = OpenHub()
+        For Each page In {"Export", "Import"}
+            ProgramHarness.OnUi(Sub()
+                                    Minodor.FBSetProgrammParameter("VorschauDemoBelegNr", Minodor.FBProgramParameterType.STRING, "")
+                                    Minodor.FBSetProgrammParameter("VorschauDemoPosNr", Minodor.FBProgramParameterType.STRING, "")
+                                End Sub)
+            Dim p As Form = If(page = "Export", CType(SettingsTests.Page(Of Minodor.FrmWarenexport)(hub.CmdWarenExport), Form), SettingsTests.Page(Of Minodor.FrmWarenimport)(hub.CmdWarenImport))
+            Dim find As Func(Of String, Control) = Function(name) ProgramHarness.OnUi(Function() p.Controls.Find(name, True).Single())
+            Dim pos = CType(find("ComboVorschauDemoPosNr"), ComboBox)
+            ' The page picks the first document by itself and lists its positions, but chooses none.
+            Assert.True(ProgramHarness.WaitFor(Function() ProgramHarness.OnUi(Function() pos.Items.Count > 0 AndAlso pos.Text = "")))
+            Dim gewicht = find("Txt" & page & "_Gewicht"), bedingung = find("Txt" & page & "_Vorgangbedingung")
+            Dim before = ProgramHarness.OnUi(Function() {gewicht.Text, bedingung.Text})
+            EditFormula("1+1")
+            ProgramHarness.OnUi(Sub() CType(find("Cmd" & page & "_Gewicht"), Button).PerformClick())
+
+            Assert.Equal({"1+1", before(1)}, ProgramHarness.OnUi(Function() {gewicht.Text, bedingung.Text}))
+            ProgramHarness.OnUi(Sub() gewicht.Text = before(0))
+        Next
+        ProgramHarness.OnUi(Sub() hub.CmdExit.PerformClick())
+    End Sub
+
+    <Fact>
     Public Sub FormelAssistentBuildsTheConditionFromTheCheckedTypesAndCountries()
         Dim hub = OpenHub()
         Dim p = WarenPage(Of Minodor.FrmWarenexport)(hub.CmdWarenExport)
