@@ -214,6 +214,8 @@ Module mdlBPKonstAnschriften2
         '--------------------------------------------------------------
         Dim BPAnsNr As Integer = -1
         '--------------------------------------------------------------
+        ' A range left by BPgetNewLastAnsNr would hide other customers' addresses.
+        If BPAnschriften2.IsRanged Then BPAnschriften2.CancelRange()
         BPAnschriften2.First()
         '--------------------------------------------------------------
         BPAnschriften2.Indices.Item("AdrNrAnsNr").Select()
