@@ -80,13 +80,18 @@ Public Class WarenTests
                             End Sub)
     End Sub
 
-    ' Test helper: the export or import page with line zeile of document RE240501 as sample.
-    Private Shared Function WarenPage(Of T As Form)(button As Button, Optional zeile As Integer = 1) As T
+    ' Test helper: the export or import page opened with no sample document or position stored.
+    Private Shared Function PageWithoutSample(Of T As Form)(button As Button) As T
         ProgramHarness.OnUi(Sub()
                                 Minodor.FBSetProgrammParameter("VorschauDemoBelegNr", Minodor.FBProgramParameterType.STRING, "")
                                 Minodor.FBSetProgrammParameter("VorschauDemoPosNr", Minodor.FBProgramParameterType.STRING, "")
                             End Sub)
-        Dim p = SettingsTests.Page(Of T)(button)
+        Return SettingsTests.Page(Of T)(button)
+    End Function
+
+    ' Test helper: the export or import page with line zeile of document RE240501 as sample.
+    Private Shared Function WarenPage(Of T As Form)(button As Button, Optional zeile As Integer = 1) As T
+        Dim p = PageWithoutSample(Of T)(button)
         Dim beleg = ProgramHarness.OnUi(Function() CType(p.Controls.Find("ComboVorschauDemoBelegNr", True).Single(), ComboBox))
         Dim pos = ProgramHarness.OnUi(Function() CType(p.Controls.Find("ComboVorschauDemoPosNr", True).Single(), ComboBox))
         ProgramHarness.OnUi(Sub() beleg.Text = "RE240501")
@@ -213,11 +218,7 @@ Public Class WarenTests
     Public Sub FxButtonBeforeASamplePositionIsChosenEditsItsOwnBox()
         Dim hub = OpenHub()
         For Each page In {"Export", "Import"}
-            ProgramHarness.OnUi(Sub()
-                                    Minodor.FBSetProgrammParameter("VorschauDemoBelegNr", Minodor.FBProgramParameterType.STRING, "")
-                                    Minodor.FBSetProgrammParameter("VorschauDemoPosNr", Minodor.FBProgramParameterType.STRING, "")
-                                End Sub)
-            Dim p As Form = If(page = "Export", CType(SettingsTests.Page(Of Minodor.FrmWarenexport)(hub.CmdWarenExport), Form), SettingsTests.Page(Of Minodor.FrmWarenimport)(hub.CmdWarenImport))
+            Dim p As Form = If(page = "Export", CType(PageWithoutSample(Of Minodor.FrmWarenexport)(hub.CmdWarenExport), Form), PageWithoutSample(Of Minodor.FrmWarenimport)(hub.CmdWarenImport))
             Dim find As Func(Of String, Control) = Function(name) ProgramHarness.OnUi(Function() p.Controls.Find(name, True).Single())
             Dim pos = CType(find("ComboVorschauDemoPosNr"), ComboBox)
             ' The page picks the first document by itself and lists its positions, but chooses none.
